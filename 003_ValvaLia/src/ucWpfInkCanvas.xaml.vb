@@ -1,0 +1,16 @@
+Imports System.Windows
+Imports System.Windows.Controls
+Imports System.Windows.Ink
+Imports System.Xaml
+
+
+Public Class ucWpfInkCanvas
+    ''' <summary>
+    ''' Hands out the live XAML canvas, so changes to its strokes show on the pad.
+    ''' </summary>
+    Public ReadOnly Property CanvasInk As InkCanvas
+        Get
+            Return inkSignCanvas
+        End Get
+    End Property
+End Class
