@@ -425,7 +425,7 @@ Public Class C_Reinstall
                         For i = 0 To ReinstallFiles.Length - 1
                             ' Keeps only the file name after the last backslash, because the lists
                             ' and the log hold bare names.
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To FIS8NRW_Reinstall.Length - 1
                             If ReinstallFiles.Contains(FIS8NRW_Reinstall(j)) Then
@@ -439,7 +439,7 @@ Public Class C_Reinstall
                     Case "WfpNG"
                         ReinstallFiles = System.IO.Directory.GetFiles(ScriptDir, "????_WfpNG.sql")
                         For i = 0 To ReinstallFiles.Length - 1
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To WfpNG_Reinstall.Length - 1
                             If InStr(WfpNG_Reinstall(j), "_WfpNG.sql") >= 1 Then
@@ -461,7 +461,7 @@ Public Class C_Reinstall
                     Case "WfpNGPHA"
                         ReinstallFiles = System.IO.Directory.GetFiles(ScriptDir, "????_WfpNGPHA.sql")
                         For i = 0 To ReinstallFiles.Length - 1
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To WfpNGPHA_Reinstall.Length - 1
 
@@ -476,7 +476,7 @@ Public Class C_Reinstall
                     Case "WfpNgSN"
                         ReinstallFiles = System.IO.Directory.GetFiles(ScriptDir, "????_WfpNgSN.sql")
                         For i = 0 To ReinstallFiles.Length - 1
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To WfpNGSN_Reinstall.Length - 1
                             If ReinstallFiles.Contains(WfpNGSN_Reinstall(j)) Then
@@ -490,7 +490,7 @@ Public Class C_Reinstall
                     Case "WfpNgHBF"
                         ReinstallFiles = System.IO.Directory.GetFiles(ScriptDir, "????_WfpNgHBF.sql")
                         For i = 0 To ReinstallFiles.Length - 1
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To WfpNgHBF_Reinstall.Length - 1
                             If ReinstallFiles.Contains(WfpNgHBF_Reinstall(j)) Then
@@ -504,7 +504,7 @@ Public Class C_Reinstall
                     Case "WfpNgBB"
                         ReinstallFiles = System.IO.Directory.GetFiles(ScriptDir, "????_WfpNgBB.sql")
                         For i = 0 To ReinstallFiles.Length - 1
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To WfpNgBB_Reinstall.Length - 1
                             If ReinstallFiles.Contains(WfpNgBB_Reinstall(j)) Then
@@ -518,7 +518,7 @@ Public Class C_Reinstall
                     Case "WfpLieferPlHKW"
                         ReinstallFiles = System.IO.Directory.GetFiles(ScriptDir, "????_WfpLieferPlHKW.sql")
                         For i = 0 To ReinstallFiles.Length - 1
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To WfpLieferPIHKW_Reinstall.Length - 1
                             If ReinstallFiles.Contains(WfpLieferPIHKW_Reinstall(j)) Then
@@ -532,7 +532,7 @@ Public Class C_Reinstall
                     Case "WfpZenmeRix"
                         ReinstallFiles = System.IO.Directory.GetFiles(ScriptDir, "????_WfpZenmeRix.sql")
                         For i = 0 To ReinstallFiles.Length - 1
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To WfpZenmeRix_Reinstall.Length - 1
                             If ReinstallFiles.Contains(WfpZenmeRix_Reinstall(j)) Then
@@ -547,7 +547,7 @@ Public Class C_Reinstall
                         ' This variant's files end in _eWMS.sql, the suffix its list entries use.
                         ReinstallFiles = System.IO.Directory.GetFiles(ScriptDir, "????_eWMS.sql")
                         For i = 0 To ReinstallFiles.Length - 1
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To WfpeWSM_Reinstall.Length - 1
                             If ReinstallFiles.Contains(WfpeWSM_Reinstall(j)) Then
@@ -561,7 +561,7 @@ Public Class C_Reinstall
                     Case "WfpNgMV"
                         ReinstallFiles = System.IO.Directory.GetFiles(ScriptDir, "????_WfpNgMV.sql")
                         For i = 0 To ReinstallFiles.Length - 1
-                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOf("\") + 1)
+                            ReinstallFiles(i) = ReinstallFiles(i).Substring(ReinstallFiles(i).LastIndexOfAny({"\"c, "/"c}) + 1)
                         Next
                         For j = 0 To WfpNG_MV_Reinstall.Length - 1
                             If ReinstallFiles.Contains(WfpNG_MV_Reinstall(j)) Then
@@ -692,6 +692,7 @@ Public Class C_Reinstall
         If File.Exists(DbScriptFilename) Then
             Dim objReader As New StreamReader(DbScriptFilename)
             Dim DBScriptText = objReader.ReadToEnd
+            objReader.Close()
             DBScriptText = Replace(DBScriptText, "go" & vbNewLine, "GO")
             If DBScriptText <> "" Then
                 ' The wait form is closed on both exits: after an error and at the end.
@@ -776,7 +777,7 @@ Public Class C_Reinstall
         Dim ClientScriptFiles() As String = {}
         Dim GruppenListe() As String = System.IO.Directory.GetFiles(ClientScriptDir, "????_*_Custom.sql")
         For i = 0 To GruppenListe.Length - 1
-            GruppenListe(i) = GruppenListe(i).Substring(GruppenListe(i).LastIndexOf("\") + 1)
+            GruppenListe(i) = GruppenListe(i).Substring(GruppenListe(i).LastIndexOfAny({"\"c, "/"c}) + 1)
         Next
         Array.Sort(GruppenListe)
 

@@ -1,0 +1,66 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+Imports System.Windows.Forms
+Imports WfpCommCore
+Imports WfpDALCore
+
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' A fresh SQLite stand-in database per test (a temp folder named in a temp ini file) holding
+''' Schema.sql and the procedures the suite's database has for users, ACLs and rights; and the user's
+''' answers to message boxes.
+''' </summary>
+Friend Module TestDb
+    Public Const Procs As String =
+        "CREATE PROCEDURE wfp_ACL_ALL_SEL @ID_ACL INT AS SELECT ACL, ID_ACL_0, ID_ACL_1, ID_ACL_2, ID_ACL_3 FROM ACL WHERE ID = @ID_ACL" & vbCrLf & "GO" & vbCrLf &
+        "CREATE PROCEDURE wfp_USERS_SEL @ID_USERS INT AS SELECT * FROM USERS WHERE ID = @ID_USERS" & vbCrLf & "GO" & vbCrLf &
+        "CREATE PROCEDURE wfp_USERS_ACL_TREEVIEW_READ @ID_USERS INT, @ID_ACL INT AS SELECT NODE_TAG FROM USERS_ACL_TREEVIEW WHERE ID_USERS = @ID_USERS AND ID_ACL = @ID_ACL AND WRITABLE = 1" & vbCrLf & "GO" & vbCrLf &
+        "CREATE PROCEDURE wfp_USERS_ACL_TREEVIEW_VISIBLE @ID_USERS INT, @ID_ACL INT AS SELECT NODE_TAG FROM USERS_ACL_TREEVIEW WHERE ID_USERS = @ID_USERS AND ID_ACL = @ID_ACL AND HIDDEN = 1" & vbCrLf
+
+    Public Sub Reset()
+        C_Data.CloseConnection()
+        Dim root = Path.Combine(Path.GetTempPath, "WfpCommCore.Tests")
+        If Directory.Exists(root) Then Directory.Delete(root, True)
+        Dim dir = Path.Combine(root, Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(dir)
+        C_SharedData.IniFilePath = Path.Combine(dir, "Test_ini.xml")
+        C_ConnStr.ConnectionIndex = 0
+        C_ConnStr.ConnStr_Save("Data Source=" & dir & ";Initial Catalog=WfpTest")
+        RunBatches(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema.sql")))
+        RunBatches(Procs)
+    End Sub
+
+    Public Sub RunBatches(ByVal sql As String)
+        For Each b In Regex.Split(sql, "^GO\r?$", RegexOptions.Multiline)
+            If b.Trim <> "" Then C_Data.ExecuteSQL(b)
+        Next
+    End Sub
+
+    Public Function Scalar(ByVal sql As String) As Object
+        Return C_Data.Table(sql).Rows(0).Item(0)
+    End Function
+
+    ''' <summary>
+    ''' Runs act and answers each message box it shows as a user would: a click on Yes (or on the
+    ''' button given), else on OK. Gives the texts of the boxes.
+    ''' </summary>
+    Public Function Answer(ByVal act As Action, Optional ByVal YesNo As String = "btnYes") As List(Of String)
+        Dim texts As New List(Of String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.OfType(Of WfpControlLibCore.ucMssgBox).ToList
+                                   texts.Add(f.Controls.Find("lblText", True)(0).Text)
+                                   Dim b = f.Controls.Find(YesNo, True)
+                                   CType(If(b.Length > 0, b(0), f.Controls.Find("btnOK", True)(0)), Button).PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+        Finally
+            t.Dispose()
+        End Try
+        Return texts
+    End Function
+End Module
