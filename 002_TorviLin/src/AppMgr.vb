@@ -176,7 +176,7 @@ Friend Class AppMgr
             ' Integrated Security value is rewritten as True, and parts without "=" are dropped.
             ' Example: "Data Source=srv;Initial Catalog=db;Integrated Security=SSPI;Timeout=5"
             ' becomes "Data Source=srv;Initial Catalog=db;Integrated Security=True".
-            Dim Element = Value.Split(";", StringSplitOptions.None)
+            Dim Element = Value.Split({";"}, StringSplitOptions.None)
 
             For i = 0 To UBound(Element)
                 If InStr(Element(i), "=") <> 0 Then

@@ -1,6 +1,6 @@
 Imports System.IO
 Imports Newtonsoft.Json
-Imports MidetorCommCore
+Imports WfpCommCore
 
 Public Class C_ConfigWorkspace
 

@@ -4,8 +4,8 @@ Imports System.ServiceModel
 Imports System.ServiceModel.Channels
 Imports System.Xml
 Imports System.Xml.Linq
-Imports MidetorCommCore
-Imports MidetorOpenXMLCore
+Imports WfpCommCore
+Imports WfpOpenXMLCore
 
 Public Class C_LicenceALNOFEN
 
@@ -124,7 +124,7 @@ Public Class C_LicenceALNOFEN
         Try
             getNGService = New MidetorNGWebService.ServiceClient(binding, endpAdress)
         Catch ex As Exception
-            If MidetorOpenXMLCore.C_XML.IniXmlConfigKey("Debug", C_SharedData.IniFilePath) = "1" Then
+            If WfpOpenXMLCore.C_XML.IniXmlConfigKey("Debug", C_SharedData.IniFilePath) = "1" Then
                 C_MssgBox.ucMssgBox("WCF Verbindung nicht möglich [" & strServiceUrl & "]" & vbCrLf & ex.ToString, ucMssgBoxTyp.Critical, "", "")
             Else
                 C_MssgBox.ucMssgBox("WCF Verbindung nicht möglich [" & strServiceUrl & "]" & vbCrLf & ex.Message, ucMssgBoxTyp.Critical, "", "")
@@ -152,8 +152,8 @@ Public Class C_LicenceALNOFEN
 
         Dim xd As New XDocument
 
-        Call MidetorOpenXMLCore.C_XML.CreateXMLHead(xd, strLogPath, "TorviLin", "LIZENZ_KEY", "Lizenz_Anfordern", "TorviLin", String.Empty)
-        Call MidetorOpenXMLCore.C_XML.CreateXMLLizenz_KEY(xd, strLogPath, "TorviLin", arr(0), arr(1), arr(2), arr(3), arr(4), arr(5))
+        Call WfpOpenXMLCore.C_XML.CreateXMLHead(xd, strLogPath, "TorviLin", "LIZENZ_KEY", "Lizenz_Anfordern", "TorviLin", String.Empty)
+        Call WfpOpenXMLCore.C_XML.CreateXMLLizenz_KEY(xd, strLogPath, "TorviLin", arr(0), arr(1), arr(2), arr(3), arr(4), arr(5))
 
         xd = XDocument.Load(strLogPath)
         Dim strKeys As String = xd.ToString
@@ -161,7 +161,7 @@ Public Class C_LicenceALNOFEN
         IO.File.Delete(strLogPath)
 
         Dim strResult As String = ""
-        Dim strServiceUrl As String = MidetorOpenXMLCore.C_XML.IniXmlConfigKey("MidetorNGWebService", C_SharedData.IniFilePath)
+        Dim strServiceUrl As String = WfpOpenXMLCore.C_XML.IniXmlConfigKey("WfpNGWebService", C_SharedData.IniFilePath)
 
         If strServiceUrl = "" Then
             LizenzAnfordern = False

@@ -1,5 +1,5 @@
-Imports MidetorCommCore
-Imports MidetorDALCore
+Imports WfpCommCore
+Imports WfpDALCore
 
 Public Class C_Main
 
@@ -8,7 +8,7 @@ Public Class C_Main
     Private Shared _alnofenActionMode As ActionMode
 
     Private Shared _isMidetorNg As Integer = -1
-    Public Shared ReadOnly Property IsMidetorNG As Boolean
+    Public Shared ReadOnly Property IsWfpNG As Boolean
         Get
             If _isMidetorNg < 0 Then
                 If C_Data.Table(" SELECT  COUNT(name)  FROM dbo.sysobjects  WHERE   id = OBJECT_ID(N'T_GMAP_PROVIDER')  AND Type = N'U' ").Rows(0).Item(0) = 0 Then

@@ -2,11 +2,11 @@ Imports GMap.NET
 Imports GMap.NET.WindowsForms
 Imports GMap.NET.WindowsForms.Markers
 Imports GMap.NET.MapProviders
-Imports MidetorOpenXMLCore
-Imports MidetorCommCore
-Imports MidetorDALCore
-Imports MidetorGMapCore
-Imports MidetorGeoCore
+Imports WfpOpenXMLCore
+Imports WfpCommCore
+Imports WfpDALCore
+Imports WfpGMapCore
+Imports WfpGeoCore
 Imports ValvaLia
 Imports DevExpress.XtraSplashScreen
 

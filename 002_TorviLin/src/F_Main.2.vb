@@ -8,16 +8,16 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraNavBar
 Imports DevExpress.XtraNavBar.ViewInfo
 Imports Microsoft.Data.SqlClient
-Imports MidetorCommCore
-Imports MidetorCommCore.C_Convert
-Imports MidetorCommCore.C_Functions
-Imports MidetorCommCore.C_MssgBox
-Imports MidetorCommCore.C_SharedData
-Imports MidetorCommCore.E_Enum
-Imports MidetorDALCore
-Imports MidetorDALCore.C_Data
+Imports WfpCommCore
+Imports WfpCommCore.C_Convert
+Imports WfpCommCore.C_Functions
+Imports WfpCommCore.C_MssgBox
+Imports WfpCommCore.C_SharedData
+Imports WfpCommCore.E_Enum
+Imports WfpDALCore
+Imports WfpDALCore.C_Data
 Imports TorviLin.C_Main
-Imports MidetorOpenXMLCore.C_XML
+Imports WfpOpenXMLCore.C_XML
 
 Partial Public Class F_Main
     Inherits DevExpress.XtraBars.Ribbon.RibbonForm

@@ -5,15 +5,15 @@ Imports GMap.NET.MapProviders
 Imports GMap.NET.WindowsForms
 Imports GMap.NET.WindowsForms.Markers
 Imports GMap.NET.WindowsForms.ToolTips
-Imports MidetorControlLibCore
-Imports MidetorGeoCore
-Imports MidetorGMapCore
-Imports MidetorOpenXMLCore
+Imports WfpControlLibCore
+Imports WfpGeoCore
+Imports WfpGMapCore
+Imports WfpOpenXMLCore
 Imports TorviLinServices
 Imports ValvaLia
-Imports MidetorCommCore
+Imports WfpCommCore
 Imports CalbeTra
-Imports MidetorCommGlDxCore
+Imports WfpCommGlDxCore
 Imports DevExpress.XtraNavBar
 Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Views.BandedGrid
@@ -343,7 +343,7 @@ Partial Public Class F_Main
 
     Private Sub bbiReport_ItemClick(sender As Object, e As ItemClickEventArgs) Handles bbiReport.ItemClick
         Dim GMapImage = ucMain.gmcGMap.ToImage
-        Dim rptPrintMap As XtraReport = New R_PrintMap(ucMain.gcMain, GMapImage)
+        Dim rptPrintMap As XtraReport = New R_MapGrid(ucMain.gcMain, GMapImage)
 
         Dim rpt As New ReportPrintTool(rptPrintMap, False)
         rpt.PreviewRibbonForm.RibbonControl.ShowPageHeadersMode = ShowPageHeadersMode.Show

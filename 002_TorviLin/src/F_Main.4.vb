@@ -286,7 +286,7 @@ Partial Public Class F_Main
             Dim strName2 As String = ""
             Dim strEMail As String = ""
             Dim lizenz As New C_LicenceALNOFEN
-            Call lizenz.Lizenz(, strInstitution, strName1, strName2, strEMail)
+            Call lizenz.Lizenz("", strInstitution, strName1, strName2, strEMail)
             ' Empty parts are left out, and each non-empty part after the institution gets a
             ' leading space. For example, an institution and an e-mail alone give "Inst mail".
             bsiLicence.Caption = strInstitution & IIf(strName1 = "", "", $" {strName1}") & IIf(strName2 = "", "", $" {strName2}") & IIf(strEMail = "", "", $" {strEMail}")

@@ -7,6 +7,19 @@ Public Class R_MapGrid
         InitializeComponent()
     End Sub
 
+    ' The call with the grid control (bbiReport): its table, put in a data set when it has none, and its main view.
+    Public Sub New(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal imgKarte As Image)
+        Me.New(InDataSet(gc.DataSource), gc.MainView, imgKarte)
+    End Sub
+
+    Private Shared Function InDataSet(ByVal dt As DataTable) As DataSet
+        If dt IsNot Nothing AndAlso dt.DataSet Is Nothing Then
+            Dim ds As New DataSet
+            ds.Tables.Add(dt)
+        End If
+        Return dt?.DataSet
+    End Function
+
     Public Sub New(gridData As DataSet, ByVal gv As DevExpress.XtraGrid.Views.Grid.GridView, ByVal imgKarte As Image)
         InitializeComponent()
 
