@@ -27,7 +27,6 @@ Namespace DevExpress.XtraBars.Docking
         Public Property AllowDockLeft As Boolean = True
         Public Property AllowDockRight As Boolean = True
         Public Property AllowDockTop As Boolean = True
-        Public Property AllowFloating As Boolean = True
         Public Property FloatOnDblClick As Boolean = True
         Public Property ShowAutoHideButton As Boolean = True
         Public Property ShowCloseButton As Boolean = True
@@ -68,7 +67,6 @@ Namespace DevExpress.XtraBars.Docking
         Public Property ID As Guid
         Public Property DockedAsTabbedDocument As Boolean
         Public Property FloatLocation As Point
-        Public Property FloatSize As Size
         Public Property OriginalSize As Size
         Public ReadOnly Property Options As New DockPanelOptions
 
@@ -92,12 +90,6 @@ Namespace DevExpress.XtraBars.Docking
         Public Sub New()
             Dock = DockingStyle.Left
         End Sub
-
-        Public ReadOnly Property ControlContainer As ControlContainer
-            Get
-                Return Controls.OfType(Of ControlContainer)().FirstOrDefault()
-            End Get
-        End Property
     End Class
 
     Public Class ControlContainer

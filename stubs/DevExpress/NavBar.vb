@@ -45,8 +45,6 @@ Namespace DevExpress.XtraNavBar
         Public Property Name As String = ""
         Public Property Tag As Object
         Public Property SmallImage As Image
-        Public Property LargeImage As Image
-        Public Event LinkClicked As NavBarLinkEventHandler
         Public Sub New()
         End Sub
         Public Sub New(caption As String)
@@ -60,9 +58,6 @@ Namespace DevExpress.XtraNavBar
                 _enabled = value : Owner?.RefreshLinks()
             End Set
         End Property
-        Friend Sub OnLinkClicked(e As NavBarLinkEventArgs)
-            RaiseEvent LinkClicked(Me, e)
-        End Sub
     End Class
 
     ''' <summary>The place of an item in a group.</summary>
@@ -80,11 +75,6 @@ Namespace DevExpress.XtraNavBar
         Public ReadOnly Property ItemName As String
             Get
                 Return Item.Name
-            End Get
-        End Property
-        Public ReadOnly Property Enabled As Boolean
-            Get
-                Return Item.Enabled
             End Get
         End Property
         ''' <summary>Clicks the link as the user would: it becomes selected and LinkClicked is raised.</summary>
@@ -113,7 +103,6 @@ Namespace DevExpress.XtraNavBar
         Public Property Tag As Object
         Public Property Expanded As Boolean
         Public Property SmallImage As Image
-        Public Property LargeImage As Image
         Public ReadOnly Property ItemLinks As New NavLinkCollection
 
         Public Sub New()
@@ -144,7 +133,6 @@ Namespace DevExpress.XtraNavBar
             Me.owner = owner
         End Sub
         Public Property ExpandedWidth As Integer = 180
-        Public Property ShowExpandButton As Boolean = True
         Public Property NavPaneState As NavPaneState
             Get
                 Return _state
@@ -228,13 +216,11 @@ Namespace DevExpress.XtraNavBar
             End Set
         End Property
 
-        ''' <summary>A click on an enabled link selects it, then raises the item's and the control's LinkClicked.</summary>
+        ''' <summary>A click on an enabled link selects it, then raises LinkClicked.</summary>
         Friend Sub ClickLink(l As NavBarItemLink)
             If Not l.Item.Enabled OrElse Not Enabled Then Return
             SelectedLink = l
-            Dim e As New NavBarLinkEventArgs(l)
-            l.Item.OnLinkClicked(e)
-            RaiseEvent LinkClicked(Me, e)
+            RaiseEvent LinkClicked(Me, New NavBarLinkEventArgs(l))
         End Sub
 
         Public Sub BeginUpdate()

@@ -136,7 +136,6 @@ Namespace DevExpress.XtraBars.Ribbon
         Inherits Component
         Private _text As String = "", _visible As Boolean = True
         Public Property Name As String = ""
-        Public Property Tag As Object
         Public ReadOnly Property Groups As New ChangeCollection(Of RibbonPageGroup)
         Friend Property Ribbon As RibbonControl
 
@@ -144,11 +143,6 @@ Namespace DevExpress.XtraBars.Ribbon
             Groups.OnInsert = Sub(g) g.Page = Me
             Groups.OnChange = Sub() Ribbon?.Rebuild()
         End Sub
-        Public Sub New(text As String)
-            Me.New()
-            _text = text
-        End Sub
-
         Public Property Text As String
             Get
                 Return _text
@@ -171,7 +165,6 @@ Namespace DevExpress.XtraBars.Ribbon
         Inherits Component
         Private _text As String = "", _visible As Boolean = True
         Public Property Name As String = ""
-        Public Property Tag As Object
         Public Property CaptionButtonVisible As DefaultBoolean = DefaultBoolean.Default
         Public Property State As RibbonPageGroupState
         Public Property AllowTextClipping As Boolean = True
@@ -182,11 +175,6 @@ Namespace DevExpress.XtraBars.Ribbon
         Public Sub New()
             ItemLinks.OnChange = Sub() Page?.Ribbon?.Rebuild()
         End Sub
-        Public Sub New(text As String)
-            Me.New()
-            _text = text
-        End Sub
-
         Public Property Text As String
             Get
                 Return _text

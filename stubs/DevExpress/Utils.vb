@@ -1,5 +1,6 @@
-' Stands in for DevExpress.Utils (not served): enums, appearance holders that are kept and ignored,
-' the image collection, and the workspace manager that saves, loads and applies layouts for real.
+' Stands in for DevExpress.Utils, .Skins and .LookAndFeel (not served): enums, appearance holders that
+' are kept and ignored, the image collection, the workspace manager that saves, loads and applies
+' layouts for real, and skin calls that only record the skin name.
 Imports System.ComponentModel
 Imports System.Drawing
 Imports System.IO
@@ -20,13 +21,6 @@ Namespace DevExpress.Utils
         NoWrap = 2
     End Enum
 
-    Public Enum HorzAlignment
-        [Default] = 0
-        Near = 1
-        Center = 2
-        Far = 3
-    End Enum
-
     ''' <summary>A point with Single coordinates (report layout positions).</summary>
     <Serializable>
     Public Structure PointFloat
@@ -41,24 +35,18 @@ Namespace DevExpress.Utils
     Public Class AppearanceOptions
         Public Property UseFont As Boolean
         Public Property UseBackColor As Boolean
-        Public Property UseForeColor As Boolean
-        Public Property UseTextOptions As Boolean
-        Public Property UseBorderColor As Boolean
-        Public Property UseImage As Boolean
     End Class
 
     Public Class TextOptions
         Public Property WordWrap As WordWrap
-        Public Property HAlignment As HorzAlignment
     End Class
 
-    ''' <summary>Appearance holder. Owner controls apply Font/ForeColor where they have them.</summary>
+    ''' <summary>Appearance holder. Owner controls apply the font where they have one.</summary>
     Public Class AppearanceObject
         Friend Changed As Action
-        Private _font As Font, _fore As Color
+        Private _font As Font
         Public Property BackColor As Color
         Public Property BackColor2 As Color
-        Public Property BorderColor As Color
         Public ReadOnly Property Options As New AppearanceOptions
         Public ReadOnly Property TextOptions As New TextOptions
         Public Property Font As Font
@@ -70,25 +58,13 @@ Namespace DevExpress.Utils
                 Changed?.Invoke()
             End Set
         End Property
-        Public Property ForeColor As Color
-            Get
-                Return _fore
-            End Get
-            Set(value As Color)
-                _fore = value : Options.UseForeColor = True
-                Changed?.Invoke()
-            End Set
-        End Property
     End Class
 
     ''' <summary>Image options of an item or form (icons are placeholders, kept only).</summary>
     Public Class ImageOptions
         Public Property Image As Image
-        Public Property LargeImage As Image
         Public Property ImageIndex As Integer = -1
         Public Property LargeImageIndex As Integer = -1
-        Public Property Icon As Icon
-        Public Property ImageUri As String
     End Class
 
     ''' <summary>Serialized image stream of an image collection (kept, its contents are not read).</summary>
@@ -333,8 +309,7 @@ Namespace DevExpress.LookAndFeel
     ''' <summary>Keeps the chosen skin name; the look of the controls does not change.</summary>
     Public Class UserLookAndFeel
         Public Shared ReadOnly Property [Default] As New UserLookAndFeel
-        Public Property SkinName As String = "DevExpress Style"
-        Public Property UseDefaultLookAndFeel As Boolean = True
+        Public Property SkinName As String = ""
         Public Sub SetSkinStyle(skinName As String)
             Me.SkinName = skinName
         End Sub

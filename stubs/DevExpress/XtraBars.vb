@@ -29,13 +29,6 @@ Namespace DevExpress.XtraBars
         Right = 2
     End Enum
 
-    Public Enum BarItemVisibility
-        Always = 0
-        Never = 1
-        OnlyInCustomizing = 2
-        OnlyInRuntime = 3
-    End Enum
-
     ''' <summary>A collection that tells its owner when it changes.</summary>
     Public Class ChangeCollection(Of T)
         Inherits Collection(Of T)
@@ -74,17 +67,16 @@ Namespace DevExpress.XtraBars
 
     ''' <summary>
     ''' An item of a ribbon, status bar or menu. Each place it is linked to shows it as a ToolStrip
-    ''' item; Caption, Enabled and Visibility are passed on to all of them, and a click raises ItemClick.
+    ''' item; Caption and Enabled are passed on to all of them, and a click raises ItemClick.
     ''' </summary>
     Public Class BarItem
         Inherits Component
         Private ReadOnly views As New List(Of ToolStripItem)
-        Private _caption As String = "", _enabled As Boolean = True, _vis As BarItemVisibility
+        Private _caption As String = "", _enabled As Boolean = True
 
         Public Property Id As Integer
         Public Property Name As String = ""
         Public Property Tag As Object
-        Public Property Hint As String
         Public Property Alignment As BarItemLinkAlignment
         Public Property Manager As BarManager
         Public ReadOnly Property ImageOptions As New ImageOptions
@@ -104,14 +96,6 @@ Namespace DevExpress.XtraBars
             End Get
             Set(value As Boolean)
                 _enabled = value : Sync()
-            End Set
-        End Property
-        Public Property Visibility As BarItemVisibility
-            Get
-                Return _vis
-            End Get
-            Set(value As BarItemVisibility)
-                _vis = value : Sync()
             End Set
         End Property
         Public Property ImageIndex As Integer
@@ -152,7 +136,6 @@ Namespace DevExpress.XtraBars
             For Each v In views
                 v.Text = _caption
                 v.Enabled = _enabled
-                v.Visible = _vis <> BarItemVisibility.Never
             Next
         End Sub
     End Class
@@ -296,7 +279,6 @@ Namespace DevExpress.XtraBars
         Public Property MenuDrawMode As MenuDrawMode
         Public Property Name As String = ""
         Public Property Ribbon As Ribbon.RibbonControl
-        Public Property Manager As BarManager
 
         Public Sub New()
         End Sub
@@ -326,7 +308,6 @@ Namespace DevExpress.XtraBars
     Public Class BarManager
         Inherits Component
         Public ReadOnly Property Items As New List(Of BarItem)
-        Public Property Form As Control
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)

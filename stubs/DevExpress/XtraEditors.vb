@@ -41,7 +41,6 @@ Namespace DevExpress.XtraEditors.Controls
 
     Public Class EditorButton
         Public Property Kind As ButtonPredefines
-        Public Property Caption As String
         Public Sub New()
         End Sub
         Public Sub New(kind As ButtonPredefines)
@@ -55,7 +54,7 @@ Namespace DevExpress.XtraEditors.Controls
 End Namespace
 
 Namespace DevExpress.XtraEditors.Repository
-    ''' <summary>Settings of an editor. Owner editors apply ReadOnly, MaxLength and PasswordChar.</summary>
+    ''' <summary>Settings of an editor. Owner editors apply ReadOnly and the font.</summary>
     Public Class RepositoryItem
         Inherits Component
         Implements ISupportInitialize
@@ -82,25 +81,6 @@ Namespace DevExpress.XtraEditors.Repository
 
     Public Class RepositoryItemTextEdit
         Inherits RepositoryItem
-        Private _max As Integer, _pwd As Char
-        Public Property MaxLength As Integer
-            Get
-                Return _max
-            End Get
-            Set(value As Integer)
-                _max = value : Changed?.Invoke()
-            End Set
-        End Property
-        Public Property PasswordChar As Char
-            Get
-                Return _pwd
-            End Get
-            Set(value As Char)
-                _pwd = value : Changed?.Invoke()
-            End Set
-        End Property
-        Public Property UseSystemPasswordChar As Boolean
-        Public Property NullText As String
     End Class
 
     Public Class RepositoryItemPictureEdit
@@ -163,7 +143,7 @@ Namespace DevExpress.XtraEditors
         Inherits UserControl
     End Class
 
-    ''' <summary>A label; the appearance's font and fore colour are applied.</summary>
+    ''' <summary>A label; the appearance's font is applied.</summary>
     Public Class LabelControl
         Inherits Label
         Public ReadOnly Property Appearance As New AppearanceObject
@@ -172,7 +152,6 @@ Namespace DevExpress.XtraEditors
         Public Sub New()
             Appearance.Changed = Sub()
                                      If Appearance.Font IsNot Nothing Then Font = Appearance.Font
-                                     If Appearance.Options.UseForeColor Then ForeColor = Appearance.ForeColor
                                  End Sub
         End Sub
 
@@ -189,20 +168,15 @@ Namespace DevExpress.XtraEditors
         Public ReadOnly Property ImageOptions As New ImageOptions
     End Class
 
-    ''' <summary>A text box; Properties' MaxLength, PasswordChar and ReadOnly are applied.</summary>
+    ''' <summary>A text box; Properties' ReadOnly and font are applied; EnterMoveNextControl moves on Enter.</summary>
     Public Class TextEdit
         Inherits TextBox
         Implements ISupportInitialize
         Public ReadOnly Property Properties As New RepositoryItemTextEdit
         Public Property EnterMoveNextControl As Boolean
-        Public Event EditValueChanged As EventHandler
 
         Public Sub New()
-            Properties.Changed = Sub()
-                                     MyBase.MaxLength = If(Properties.MaxLength > 0, Properties.MaxLength, 32767)
-                                     MyBase.PasswordChar = Properties.PasswordChar
-                                     MyBase.ReadOnly = Properties.ReadOnly
-                                 End Sub
+            Properties.Changed = Sub() MyBase.ReadOnly = Properties.ReadOnly
             Properties.Appearance.Changed = Sub()
                                                 If Properties.Appearance.Font IsNot Nothing Then Font = Properties.Appearance.Font
                                             End Sub
@@ -216,11 +190,6 @@ Namespace DevExpress.XtraEditors
                 Text = If(value Is Nothing OrElse IsDBNull(value), "", value.ToString())
             End Set
         End Property
-
-        Protected Overrides Sub OnTextChanged(e As EventArgs)
-            MyBase.OnTextChanged(e)
-            RaiseEvent EditValueChanged(Me, e)
-        End Sub
 
         Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
             MyBase.OnKeyDown(e)
@@ -271,15 +240,6 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
-        Public Shadows Property Image As Image
-            Get
-                Return MyBase.Image
-            End Get
-            Set(value As Image)
-                EditValue = value
-            End Set
-        End Property
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
@@ -292,7 +252,6 @@ Namespace DevExpress.XtraEditors
         Implements ISupportInitialize
         Private _caption As String = ""
         Private _show As Boolean = True
-        Public ReadOnly Property AppearanceCaption As New AppearanceObject
         Public Property ShowCaption As Boolean
             Get
                 Return _show
@@ -326,46 +285,25 @@ Namespace DevExpress.XtraEditors
         End Sub
     End Class
 
-    ''' <summary>
-    ''' Two panels with a movable splitter between them. Horizontal (the default) puts Panel1 left
-    ''' of Panel2; SplitterPosition is Panel1's width (or height).
-    ''' </summary>
+    ''' <summary>Two panels side by side with a movable splitter; SplitterPosition is Panel1's width.</summary>
     Public Class SplitContainerControl
         Inherits Control
         Implements ISupportInitialize
-        Public ReadOnly Property Panel1 As New SplitGroupPanel
-        Public ReadOnly Property Panel2 As New SplitGroupPanel
-        Private ReadOnly splitter As New Splitter
-        Private _horizontal As Boolean = True
+        Public ReadOnly Property Panel1 As New SplitGroupPanel With {.Dock = DockStyle.Left}
+        Public ReadOnly Property Panel2 As New SplitGroupPanel With {.Dock = DockStyle.Fill}
 
         Public Sub New()
-            Panel2.Dock = DockStyle.Fill
             Controls.Add(Panel2)
-            Controls.Add(splitter)
+            Controls.Add(New Splitter With {.Dock = DockStyle.Left})
             Controls.Add(Panel1)
-            Arrange()
         End Sub
-
-        Private Sub Arrange()
-            Panel1.Dock = If(_horizontal, DockStyle.Left, DockStyle.Top)
-            splitter.Dock = Panel1.Dock
-        End Sub
-
-        Public Property Horizontal As Boolean
-            Get
-                Return _horizontal
-            End Get
-            Set(value As Boolean)
-                _horizontal = value : Arrange()
-            End Set
-        End Property
 
         Public Property SplitterPosition As Integer
             Get
-                Return If(_horizontal, Panel1.Width, Panel1.Height)
+                Return Panel1.Width
             End Get
             Set(value As Integer)
-                If _horizontal Then Panel1.Width = value Else Panel1.Height = value
+                Panel1.Width = value
             End Set
         End Property
 
