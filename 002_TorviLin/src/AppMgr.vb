@@ -260,7 +260,7 @@ Friend Class AppMgr
     ''' </summary>
     Private Shared Sub Application_ThreadException(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
         Dim ss As String = ""
-        Dim ssArr = Split(e.Exception.ToString, vbNewLine)
+        Dim ssArr = Split(e.Exception.ToString, Environment.NewLine)
         Dim copied As Boolean = True
 
         For i = LBound(ssArr) To UBound(ssArr)
