@@ -21,6 +21,13 @@ Namespace DevExpress.XtraWaitForm
             Controls.Add(lblCaption)
         End Sub
 
+        ''' <summary>Shown without taking the focus from the window the user types in.</summary>
+        Protected Overrides ReadOnly Property ShowWithoutActivation As Boolean
+            Get
+                Return True
+            End Get
+        End Property
+
         Public Overridable Sub SetCaption(ByVal caption As String)
             lblCaption.Text = caption
         End Sub
