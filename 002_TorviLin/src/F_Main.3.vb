@@ -295,7 +295,7 @@ Partial Public Class F_Main
             Dim img = ucMain.gmcGMap.ToImage()
             If img IsNot Nothing Then
                 If fDlg.ShowDialog = DialogResult.OK Then
-                    img.Save(fDlg.FileName)
+                    img.Save(fDlg.FileName, If(fDlg.FileName.ToLower.EndsWith(".bmp"), Imaging.ImageFormat.Bmp, If(fDlg.FileName.ToLower.EndsWith(".png"), Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg)))
                     C_MssgBox.ucMssgBox("Karte gespeicherte: " & fDlg.FileName, ucMssgBoxTyp.Information, "", "")
                 End If
             End If

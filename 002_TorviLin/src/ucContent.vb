@@ -257,7 +257,7 @@ Public Class ucContent
         If dtGrid.Columns.Contains("ID") = False Then
             strColHit &= IIf(strColHit = "", "", " , ") & "ID"
         End If
-        If dtGrid.Columns.Contains("GEO_BINARY") = False Then
+        If dtGrid.Columns.Contains("GEO_BINARY") = False AndAlso dtGrid.Columns.Contains("GEO") = False Then
             strColHit &= IIf(strColHit = "", "", " , ") & "GEO_BINARY"
         End If
         If dtGrid.Columns.Contains("GEO_TYPE") = False Then

@@ -327,7 +327,8 @@ Friend Class TSqlEngine
             Dim a = Args(l, i + 1, e)
             Dim prop = a(1)(0).Text.Trim("'"c).ToUpperInvariant
             Dim typ = If(prop = "ISPROCEDURE", "P", If(prop = "ISVIEW", "V", If(prop = "ISUSERTABLE" OrElse prop = "ISTABLE", "U", "?")))
-            o.AddRange(Tokenize("(SELECT COUNT(*) FROM sysobjects WHERE id = " & Render(Translate(a(0))) & " AND type = '" & typ & "')"))
+            ' the id is tested outside the subquery, so a column such as sysobjects' own id names the outer row
+            o.AddRange(Tokenize("(" & Render(Translate(a(0))) & " IN (SELECT id FROM sysobjects WHERE type = '" & typ & "'))"))
             i = e + 1 : Continue While
          ElseIf (u = "GEOMETRY" OrElse u = "GEOGRAPHY") AndAlso i + 2 < l.Count AndAlso l(i + 1).Text = "::" Then
             ' geometry::STGeomFromText(a, b) -> GEO('STGeomFromText', a, b)

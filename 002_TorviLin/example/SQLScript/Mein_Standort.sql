@@ -1,0 +1,7 @@
+-- Points with their position as WKT too (GEO, read by Bearbeiten) and the address of the ACL the program runs for (#ID_ACL#)
+SELECT O.ID, O.BEZEICHNUNG, O.GEO_TYPE, O.GMAP_PIN_TYPE, O.TOOLTIP, O.GEO.STAsText() AS GEO, O.GEO.STAsBinary() AS GEO_BINARY, ADR.ID AS ID_ADR, ADR.NAME AS ZUSTAENDIG
+FROM T_OBJEKT O
+JOIN ACL ON ACL.ID = #ID_ACL#
+LEFT JOIN ADR ON ADR.ID = ACL.ID_ADR
+WHERE O.GEO_TYPE = N'POINT'
+ORDER BY O.ID
