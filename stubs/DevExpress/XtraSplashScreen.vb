@@ -9,6 +9,7 @@ Namespace DevExpress.XtraSplashScreen
         Private Shared _default As SplashScreenManager
         Private _form As DevExpress.XtraWaitForm.WaitForm
         Private _thread As Thread
+        Private _focused As Control
 
         ''' <summary>The manager of the wait form shown now; Nothing when none is shown.</summary>
         Public Shared ReadOnly Property [Default] As SplashScreenManager
@@ -28,7 +29,10 @@ Namespace DevExpress.XtraSplashScreen
                 Return
             End If
             Dim parent As Drawing.Rectangle = If(parentForm IsNot Nothing AndAlso parentForm.Visible, parentForm.Bounds, Screen.PrimaryScreen.WorkingArea)
-            Dim m As New SplashScreenManager
+            Dim m As New SplashScreenManager With {._focused = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.ContainsFocus)}
+            While TypeOf m._focused Is ContainerControl AndAlso CType(m._focused, ContainerControl).ActiveControl IsNot Nothing
+                m._focused = CType(m._focused, ContainerControl).ActiveControl
+            End While
             Using shown As New ManualResetEvent(False)
                 m._thread = New Thread(Sub()
                                            Dim f = CType(Activator.CreateInstance(type), DevExpress.XtraWaitForm.WaitForm)
@@ -54,6 +58,8 @@ Namespace DevExpress.XtraSplashScreen
             _default = Nothing
             m._form.Invoke(New MethodInvoker(AddressOf m._form.Close))
             m._thread.Join()
+            ' the control the user typed in gets the focus back (a wait form takes none; here its window took it)
+            If m._focused IsNot Nothing AndAlso m._focused.IsHandleCreated Then m._focused.BeginInvoke(New MethodInvoker(Sub() m._focused.Focus()))
         End Sub
 
         Public Sub SetWaitFormCaption(ByVal caption As String)

@@ -159,7 +159,10 @@ Public Class MainWindowTests
                Mouse("OnMouseClick", New PointLatLng(48.24, 14.41))
                Assert.Equal("Zone 1", Row())
 
-               Uc.gvMain.ActiveFilterString = "[GRUPPE] = 'Netz'"
+               ' the user types into the filter row's GRUPPE box
+               Dim gruppe = Uc.gcMain.Controls.OfType(Of Panel).SelectMany(Function(p) p.Controls.OfType(Of TextBox)).Where(Function(t) t.Visible).ToList()(1)
+               gruppe.Text = "Netz"
+               Assert.Equal(2, Uc.gvMain.DataRowCount)
                Assert.Equal("0/1/1", Geo())
                Uc.gvMain.ClearColumnsFilter()
                Assert.Equal("3/1/1", Geo())
