@@ -7,45 +7,16 @@ Imports System.Windows.Forms
 ''' character.
 ''' </summary>
 Public Class ucText
-    Inherits UserControl
+    Inherits ucCaptionBox(Of TextBox)
 
-    Protected lblCaption As New Label With {.AutoSize = False, .TextAlign = ContentAlignment.MiddleLeft, .Dock = DockStyle.Left, .Width = 100}
-    Protected txtValue As New TextBox With {.Width = 120}
     Private _sizeLong As Boolean
     Private _required As Boolean
 
     Public Sub New()
-        Controls.Add(txtValue)
-        Controls.Add(lblCaption)
+        MyBase.New(New Label With {.AutoSize = False, .TextAlign = ContentAlignment.MiddleLeft, .Dock = DockStyle.Left, .Width = 100},
+                   New TextBox With {.Width = 120}, 32767)
         Height = 20
     End Sub
-
-    Public Property ValueCaption As String
-        Get
-            Return lblCaption.Text
-        End Get
-        Set(value As String)
-            lblCaption.Text = value
-        End Set
-    End Property
-
-    Public Property Value As String
-        Get
-            Return txtValue.Text
-        End Get
-        Set(value As String)
-            txtValue.Text = value
-        End Set
-    End Property
-
-    Public Property ValueMaxLenght As Integer
-        Get
-            Return If(txtValue.MaxLength = 32767, 0, txtValue.MaxLength)
-        End Get
-        Set(value As Integer)
-            txtValue.MaxLength = If(value <= 0, 32767, value)
-        End Set
-    End Property
 
     ''' <summary>A required field shows its caption in bold; C_Layout.RequiredCheckDX tests it.</summary>
     Public Property ValueRequired As Boolean

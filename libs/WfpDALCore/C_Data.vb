@@ -49,17 +49,17 @@ Public Class C_Data
    End Sub
    ''' <summary>Commits the open transaction; without one nothing happens.</summary>
    Public Shared Sub Commit()
-      If _tr Is Nothing Then Exit Sub
-      Dim t = _tr
-      _tr = Nothing
-      t.Commit()
+      EndTransaction(True)
    End Sub
    ''' <summary>Rolls the open transaction back; without one nothing happens.</summary>
    Public Shared Sub Rollback()
+      EndTransaction(False)
+   End Sub
+   Private Shared Sub EndTransaction(ByVal doCommit As Boolean)
       If _tr Is Nothing Then Exit Sub
       Dim t = _tr
       _tr = Nothing
-      t.Rollback()
+      If doCommit Then t.Commit() Else t.Rollback()
    End Sub
 
    Private Shared Function Command(ByVal sql As String, ByVal pars() As SqlParameter) As SqlCommand

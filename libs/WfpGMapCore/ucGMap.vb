@@ -23,6 +23,14 @@ Public Class ucGMap
 
     Public Sub New()
         InitializeComponent()
+        AddHandler Map.OnMarkerClick, Sub(item, e) RaiseEvent Map_OnMarkerClick(item, e)
+        AddHandler Map.OnRouteClick, Sub(item, e) RaiseEvent Map_OnRouteClick(item, e)
+        AddHandler Map.OnPolygonClick, Sub(item, e) RaiseEvent Map_OnPolygonClick(item, e)
+        AddHandler Map.OnMarkerEnter, Sub(item) RaiseEvent Map_OnMarkerEnter(item)
+        AddHandler Map.MouseDown, Sub(sender, e) RaiseEvent Map_MouseDown(sender, e)
+        AddHandler Map.MouseMove, Sub(sender, e) RaiseEvent Map_MouseMove(sender, e)
+        AddHandler Map.MouseUp, Sub(sender, e) RaiseEvent Map_MouseUp(sender, e)
+        AddHandler Map.MouseClick, Sub(sender, e) RaiseEvent Map_MouseClick(sender, e)
         InitMapProvider(C_GMapComm.GetDefMapProviderList)
     End Sub
 
@@ -107,31 +115,6 @@ Public Class ucGMap
 
     Private Sub btnLayers_Click(sender As Object, e As EventArgs) Handles btnLayers.Click
         cmsLayers.Show(btnLayers, New Point(0, btnLayers.Height))
-    End Sub
-
-    Private Sub Map_OnMarkerClick1(item As GMapMarker, e As MouseEventArgs) Handles Map.OnMarkerClick
-        RaiseEvent Map_OnMarkerClick(item, e)
-    End Sub
-    Private Sub Map_OnRouteClick1(item As GMapRoute, e As MouseEventArgs) Handles Map.OnRouteClick
-        RaiseEvent Map_OnRouteClick(item, e)
-    End Sub
-    Private Sub Map_OnPolygonClick1(item As GMapPolygon, e As MouseEventArgs) Handles Map.OnPolygonClick
-        RaiseEvent Map_OnPolygonClick(item, e)
-    End Sub
-    Private Sub Map_OnMarkerEnter1(item As GMapMarker) Handles Map.OnMarkerEnter
-        RaiseEvent Map_OnMarkerEnter(item)
-    End Sub
-    Private Sub Map_MouseDown1(sender As Object, e As MouseEventArgs) Handles Map.MouseDown
-        RaiseEvent Map_MouseDown(sender, e)
-    End Sub
-    Private Sub Map_MouseMove1(sender As Object, e As MouseEventArgs) Handles Map.MouseMove
-        RaiseEvent Map_MouseMove(sender, e)
-    End Sub
-    Private Sub Map_MouseUp1(sender As Object, e As MouseEventArgs) Handles Map.MouseUp
-        RaiseEvent Map_MouseUp(sender, e)
-    End Sub
-    Private Sub Map_MouseClick1(sender As Object, e As MouseEventArgs) Handles Map.MouseClick
-        RaiseEvent Map_MouseClick(sender, e)
     End Sub
 
 End Class

@@ -78,16 +78,20 @@ Public Class C_XML
       Return sec.Elements("add").FirstOrDefault(Function(x) CStr(x.Attribute("key")) = strKey)
    End Function
 
-   Private Shared Function Read(strPath As String, steps() As String, strKey As String) As String
+   ''' <summary>The key's entry in the file (which becomes the current one); Nothing where the file or the key is missing.</summary>
+   Private Shared Function Find(strPath As String, steps() As String, strKey As String) As XElement
       _iniPath = strPath
-      If Not File.Exists(strPath) Then Return ""
-      Dim e = Entry(Section(XDocument.Load(strPath), steps, False), strKey)
+      If Not File.Exists(strPath) Then Return Nothing
+      Return Entry(Section(XDocument.Load(strPath), steps, False), strKey)
+   End Function
+
+   Private Shared Function Read(strPath As String, steps() As String, strKey As String) As String
+      Dim e = Find(strPath, steps, strKey)
       Return If(e Is Nothing, "", CStr(e.Attribute("value")))
    End Function
 
    Private Shared Function SetDefault(strPath As String, steps() As String, strKey As String, strDefault As String, strComment As String) As String
-      _iniPath = strPath
-      Dim e = If(File.Exists(strPath), Entry(Section(XDocument.Load(strPath), steps, False), strKey), Nothing)
+      Dim e = Find(strPath, steps, strKey)
       If e IsNot Nothing Then Return CStr(e.Attribute("value"))
       Write(strPath, steps, strKey, strDefault, strComment)
       Return strDefault

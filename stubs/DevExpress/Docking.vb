@@ -35,8 +35,7 @@ Namespace DevExpress.XtraBars.Docking
 
     ''' <summary>Places its root panels in Form: docked by their Dock style unless a document shows them.</summary>
     Public Class DockManager
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DesignComponent
         Public Property Form As ContainerControl
         Public ReadOnly Property DockingOptions As New DockingOptions
         Public ReadOnly Property RootPanels As New ChangeCollection(Of DockPanel)
@@ -51,11 +50,6 @@ Namespace DevExpress.XtraBars.Docking
         Public Sub New(container As IContainer)
             Me.New()
             container?.Add(Me)
-        End Sub
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
     End Class
 
@@ -105,8 +99,7 @@ Namespace DevExpress.XtraBars.Docking2010
 
     ''' <summary>Shows its view's documents in ContainerControl when initialisation ends.</summary>
     Public Class DocumentManager
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DesignComponent
         Public Property ContainerControl As ContainerControl
         Public Property View As Views.BaseView
         Public ReadOnly Property ViewCollection As New ChangeCollection(Of Views.BaseView)
@@ -114,12 +107,10 @@ Namespace DevExpress.XtraBars.Docking2010
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
+            MyBase.New(container)
         End Sub
 
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        Public Overrides Sub EndInit()
             If ContainerControl IsNot Nothing Then View?.Build(ContainerControl)
         End Sub
     End Class
@@ -129,14 +120,14 @@ End Namespace
 Namespace DevExpress.XtraBars.Docking2010.Views
 
     Public MustInherit Class BaseView
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DesignComponent
         Public ReadOnly Property Documents As New ChangeCollection(Of BaseDocument)
+        Public Sub New()
+        End Sub
+        Public Sub New(container As IContainer)
+            MyBase.New(container)
+        End Sub
         Friend MustOverride Sub Build(host As ContainerControl)
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 
     Public Class DocumentProperties
@@ -147,8 +138,7 @@ Namespace DevExpress.XtraBars.Docking2010.Views
 
     ''' <summary>A document: the control named ControlName shown under Caption (or the control's Text).</summary>
     Public Class BaseDocument
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DesignComponent
         Public Property Caption As String = ""
         Public Property ControlName As String = ""
         Public Property Control As Control
@@ -158,11 +148,7 @@ Namespace DevExpress.XtraBars.Docking2010.Views
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
-        End Sub
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            MyBase.New(container)
         End Sub
     End Class
 
@@ -180,17 +166,12 @@ Namespace DevExpress.XtraBars.Docking2010.Views.Tabbed
     End Class
 
     Public Class DocumentGroup
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DesignComponent
         Public ReadOnly Property Items As New ChangeCollection(Of Document)
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
-        End Sub
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            MyBase.New(container)
         End Sub
     End Class
 
@@ -213,7 +194,7 @@ Namespace DevExpress.XtraBars.Docking2010.Views.Tabbed
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
+            MyBase.New(container)
         End Sub
 
         Friend Overrides Sub Build(host As ContainerControl)

@@ -132,23 +132,19 @@ Namespace DevExpress.XtraBars.Ribbon
         End Sub
     End Class
 
-    Public Class RibbonPage
+    ''' <summary>A page or a group: a change of Text or Visible rebuilds the ribbon that shows it.</summary>
+    Public MustInherit Class RibbonPart
         Inherits Component
         Private _text As String = "", _visible As Boolean = True
         Public Property Name As String = ""
-        Public ReadOnly Property Groups As New ChangeCollection(Of RibbonPageGroup)
-        Friend Property Ribbon As RibbonControl
+        Friend MustOverride ReadOnly Property ShownIn As RibbonControl
 
-        Public Sub New()
-            Groups.OnInsert = Sub(g) g.Page = Me
-            Groups.OnChange = Sub() Ribbon?.Rebuild()
-        End Sub
         Public Property Text As String
             Get
                 Return _text
             End Get
             Set(value As String)
-                _text = value : Ribbon?.Rebuild()
+                _text = value : ShownIn?.Rebuild()
             End Set
         End Property
         Public Property Visible As Boolean
@@ -156,41 +152,44 @@ Namespace DevExpress.XtraBars.Ribbon
                 Return _visible
             End Get
             Set(value As Boolean)
-                _visible = value : Ribbon?.Rebuild()
+                _visible = value : ShownIn?.Rebuild()
             End Set
         End Property
     End Class
 
+    Public Class RibbonPage
+        Inherits RibbonPart
+        Public ReadOnly Property Groups As New ChangeCollection(Of RibbonPageGroup)
+        Friend Property Ribbon As RibbonControl
+        Friend Overrides ReadOnly Property ShownIn As RibbonControl
+            Get
+                Return Ribbon
+            End Get
+        End Property
+
+        Public Sub New()
+            Groups.OnInsert = Sub(g) g.Page = Me
+            Groups.OnChange = Sub() Ribbon?.Rebuild()
+        End Sub
+    End Class
+
     Public Class RibbonPageGroup
-        Inherits Component
-        Private _text As String = "", _visible As Boolean = True
-        Public Property Name As String = ""
+        Inherits RibbonPart
         Public Property CaptionButtonVisible As DefaultBoolean = DefaultBoolean.Default
         Public Property State As RibbonPageGroupState
         Public Property AllowTextClipping As Boolean = True
         Public ReadOnly Property ItemLinks As New BarItemLinkCollection
         Public Event CaptionButtonClick As RibbonPageGroupEventHandler
         Friend Property Page As RibbonPage
+        Friend Overrides ReadOnly Property ShownIn As RibbonControl
+            Get
+                Return Page?.Ribbon
+            End Get
+        End Property
 
         Public Sub New()
-            ItemLinks.OnChange = Sub() Page?.Ribbon?.Rebuild()
+            ItemLinks.OnChange = Sub() ShownIn?.Rebuild()
         End Sub
-        Public Property Text As String
-            Get
-                Return _text
-            End Get
-            Set(value As String)
-                _text = value : Page?.Ribbon?.Rebuild()
-            End Set
-        End Property
-        Public Property Visible As Boolean
-            Get
-                Return _visible
-            End Get
-            Set(value As Boolean)
-                _visible = value : Page?.Ribbon?.Rebuild()
-            End Set
-        End Property
 
         Friend Sub OnCaptionButtonClick()
             RaiseEvent CaptionButtonClick(Me, New RibbonPageGroupEventArgs(Me))

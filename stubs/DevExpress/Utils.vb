@@ -98,10 +98,27 @@ Namespace DevExpress.Utils
         End Property
     End Class
 
-    ''' <summary>Images by index and key.</summary>
-    Public Class ImageCollection
+    ''' <summary>
+    ''' Base of the designer components: the container constructor adds the component to the form's
+    ''' container; BeginInit and EndInit do nothing unless a component overrides them.
+    ''' </summary>
+    Public Class DesignComponent
         Inherits Component
         Implements ISupportInitialize
+        Public Sub New()
+        End Sub
+        Public Sub New(container As IContainer)
+            container?.Add(Me)
+        End Sub
+        Public Overridable Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Overridable Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    ''' <summary>Images by index and key.</summary>
+    Public Class ImageCollection
+        Inherits DesignComponent
 
         Public ReadOnly Property Images As New ImageKeyList
         Public Property ImageStream As ImageCollectionStreamer
@@ -109,24 +126,18 @@ Namespace DevExpress.Utils
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
+            MyBase.New(container)
         End Sub
 
         Public Sub InsertImage(image As Image, name As String, resourceType As Type, index As Integer)
             Images.Insert(index, image, name)
         End Sub
 
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
-
     End Class
 
     ''' <summary>An image collection shared by several controls.</summary>
     Public Class SharedImageCollection
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DesignComponent
 
         Public ReadOnly Property ImageSource As New ImageCollection
         Public Property ParentControl As Control
@@ -134,11 +145,7 @@ Namespace DevExpress.Utils
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
-        End Sub
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            MyBase.New(container)
         End Sub
     End Class
 
@@ -162,7 +169,7 @@ Namespace DevExpress.Utils
     ''' from the live control, written to and read from an XML file, and applied back.
     ''' </summary>
     Public Class WorkspaceManager
-        Inherits Component
+        Inherits DesignComponent
 
         Private Class Workspace
             Implements IWorkspace
@@ -183,7 +190,7 @@ Namespace DevExpress.Utils
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
+            MyBase.New(container)
         End Sub
 
         Public ReadOnly Property Workspaces As IEnumerable(Of IWorkspace)

@@ -273,8 +273,7 @@ Namespace DevExpress.XtraBars
 
     ''' <summary>A context menu of item links.</summary>
     Public Class PopupMenu
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DesignComponent
         Public ReadOnly Property ItemLinks As New BarItemLinkCollection
         Public Property MenuDrawMode As MenuDrawMode
         Public Property Name As String = ""
@@ -283,7 +282,7 @@ Namespace DevExpress.XtraBars
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
+            MyBase.New(container)
         End Sub
 
         Friend Sub Fill(target As ToolStripItemCollection)
@@ -298,20 +297,15 @@ Namespace DevExpress.XtraBars
             AddHandler m.Closed, Sub() m.BeginInvoke(New Action(AddressOf m.Dispose))
             m.Show(p)
         End Sub
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 
     Public Class BarManager
-        Inherits Component
+        Inherits DesignComponent
         Public ReadOnly Property Items As New List(Of BarItem)
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
+            MyBase.New(container)
         End Sub
     End Class
 
@@ -321,18 +315,13 @@ Namespace DevExpress.XtraBars
 
     ''' <summary>Paint settings of bars and docking (kept, not applied).</summary>
     Public Class BarAndDockingController
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DesignComponent
         Public Property PaintStyleName As String
         Public ReadOnly Property PropertiesBar As New BarProperties
         Public Sub New()
         End Sub
         Public Sub New(container As IContainer)
-            container?.Add(Me)
-        End Sub
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            MyBase.New(container)
         End Sub
     End Class
 

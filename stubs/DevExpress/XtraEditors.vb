@@ -56,8 +56,7 @@ End Namespace
 Namespace DevExpress.XtraEditors.Repository
     ''' <summary>Settings of an editor. Owner editors apply ReadOnly and the font.</summary>
     Public Class RepositoryItem
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DesignComponent
         Friend Changed As Action
         Private _readOnly As Boolean
         Public Property Name As String = ""
@@ -73,10 +72,6 @@ Namespace DevExpress.XtraEditors.Repository
                 _readOnly = value : Changed?.Invoke()
             End Set
         End Property
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 
     Public Class RepositoryItemTextEdit

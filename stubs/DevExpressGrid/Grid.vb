@@ -190,8 +190,7 @@ Namespace DevExpress.XtraGrid.Views.Base
     End Class
 
     Public MustInherit Class BaseView
-        Inherits Component
-        Implements ISupportInitialize
+        Inherits DevExpress.Utils.DesignComponent
         Private _grid As GridControl
 
         Public Property Name As String = ""
@@ -213,11 +212,6 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Friend MustOverride Sub Attach()
         Friend MustOverride Sub Bind()
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 
     Public MustInherit Class ColumnView

@@ -71,7 +71,7 @@ Namespace DevExpress.XtraReports.UI
 
     ''' <summary>Holds the appearance values that are set; unset ones come from the style or the parent.</summary>
     Public MustInherit Class XRAppearance
-        Inherits Component
+        Inherits DesignComponent
         Friend ReadOnly Own As New Dictionary(Of String, Object)
         Public Property Name As String = ""
         Protected Function GetOwn(key As String, def As Object) As Object
@@ -261,11 +261,6 @@ Namespace DevExpress.XtraReports.UI
             If key = "BackColor" OrElse Parent Is Nothing Then Return def
             Return Parent.Resolve(key, def)
         End Function
-
-        Public Sub BeginInit()
-        End Sub
-        Public Sub EndInit()
-        End Sub
     End Class
 
     Public Class XRLabel
@@ -399,7 +394,6 @@ Namespace DevExpress.XtraReports.UI
     ''' </summary>
     Public Class XtraReport
         Inherits Band
-        Implements ISupportInitialize
 
         Public Sub New()
             Bands = New BandCollection(Me)
@@ -431,11 +425,6 @@ Namespace DevExpress.XtraReports.UI
         End Sub
         Public Sub LoadLayout(fileName As String)
             ReportLayout.Load(Me, fileName)
-        End Sub
-
-        Public Sub BeginInit1() Implements ISupportInitialize.BeginInit
-        End Sub
-        Public Sub EndInit1() Implements ISupportInitialize.EndInit
         End Sub
 
         Protected Overrides Sub Dispose(disposing As Boolean)

@@ -1,4 +1,3 @@
-Imports System.Collections.Concurrent
 Imports System.IO
 Imports System.Reflection
 Imports System.Text.RegularExpressions
@@ -14,8 +13,7 @@ Imports WfpDALCore
 ''' </summary>
 Friend Module MainSession
 
-    Private ReadOnly Work As New BlockingCollection(Of Action)
-    Private ReadOnly UiThread As Thread = StartThread()
+    Private ReadOnly UiThread As New StaThread
     ''' <summary>Texts of the message boxes answered so far.</summary>
     Friend ReadOnly Boxes As New List(Of String)
     ''' <summary>The button the next boxes are answered with (btnYes, btnNo; OK where there is no such button).</summary>
@@ -28,36 +26,21 @@ Friend Module MainSession
     ''' <summary>Called with each box before it is answered (a try in the window takes its screenshot there).</summary>
     Friend BeforeAnswer As Action(Of Form)
 
-    Private Function StartThread() As Thread
-        Dim t As New Thread(Sub()
-                                For Each a In Work.GetConsumingEnumerable()
-                                    a()
-                                Next
-                            End Sub) With {.IsBackground = True}
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Return t
-    End Function
-
     ''' <summary>Runs act on the UI thread, answering message boxes; gives their texts.</summary>
     Friend Function Ui(act As Action) As List(Of String)
-        Dim failure As Exception = Nothing
-        Dim done As New ManualResetEventSlim
-        Work.Add(Sub()
-                     Boxes.Clear()
-                     Dim t As New Windows.Forms.Timer With {.Interval = 150}
-                     AddHandler t.Tick, Sub() AnswerBoxes()
-                     t.Start()
-                     Try
-                         act()
-                     Catch ex As Exception
-                         failure = ex
-                     End Try
-                     t.Stop()
-                     done.Set()
-                 End Sub)
-        If Not done.Wait(120000) Then Throw New TimeoutException()
-        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        Dim posted = UiThread.Post(Sub()
+                                       Boxes.Clear()
+                                       Dim t As New Windows.Forms.Timer With {.Interval = 150}
+                                       AddHandler t.Tick, Sub() AnswerBoxes()
+                                       t.Start()
+                                       Try
+                                           act()
+                                       Finally
+                                           t.Stop()
+                                       End Try
+                                   End Sub)
+        If Not posted.Done.Wait(120000) Then Throw New TimeoutException()
+        If posted.Failure IsNot Nothing Then Throw New Exception(posted.Failure.Message, posted.Failure)
         Return New List(Of String)(Boxes)
     End Function
 

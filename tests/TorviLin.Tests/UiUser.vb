@@ -20,19 +20,41 @@ Friend Module UiUser
         Public Act As Action(Of Form)
     End Class
 
-    Private ReadOnly UiWork As New BlockingCollection(Of Action)
-    Private ReadOnly UiThread As Thread = StartUiThread()
+    Private ReadOnly UiThread As New StaThread
 
-    Private Function StartUiThread() As Thread
-        Dim t As New Thread(Sub()
-                                For Each a In UiWork.GetConsumingEnumerable()
-                                    a()
-                                Next
-                            End Sub) With {.IsBackground = True}
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Return t
-    End Function
+    ''' <summary>A long-lived STA thread that runs the work posted to it, one piece after another.</summary>
+    Friend Class StaThread
+        Private ReadOnly queue As New BlockingCollection(Of Action)
+
+        Public Sub New()
+            Dim t As New Thread(Sub()
+                                    For Each a In queue.GetConsumingEnumerable()
+                                        a()
+                                    Next
+                                End Sub) With {.IsBackground = True}
+            t.SetApartmentState(ApartmentState.STA)
+            t.Start()
+        End Sub
+
+        ''' <summary>Queues the work; Done is set when it has run, Failure is what it threw.</summary>
+        Public Function Post(work As Action) As Posted
+            Dim p As New Posted
+            queue.Add(Sub()
+                          Try
+                              work()
+                          Catch ex As Exception
+                              p.Failure = ex
+                          End Try
+                          p.Done.Set()
+                      End Sub)
+            Return p
+        End Function
+
+        Friend Class Posted
+            Public ReadOnly Done As New ManualResetEventSlim
+            Public Failure As Exception
+        End Class
+    End Class
 
     Friend Function Answer(formType As String, act As Action(Of Form)) As UiStep
         Return New UiStep With {.FormType = formType, .Act = act}
@@ -41,20 +63,11 @@ Friend Module UiUser
     ''' <summary>Runs the work on the UI thread and answers the windows it opens with the steps.</summary>
     Friend Function Run(work As Action, ParamArray steps() As UiStep) As List(Of String)
         Dim log As New List(Of String)
-        Dim failure As Exception = Nothing
-        Dim done As New ManualResetEventSlim
-        UiWork.Add(Sub()
-                            Try
-                                work()
-                            Catch ex As Exception
-                                failure = ex
-                            End Try
-                            done.Set()
-                        End Sub)
+        Dim posted = UiThread.Post(work)
         Dim pending As New Queue(Of UiStep)(steps)
         Dim lastTop As Form = Nothing
         Dim until = Date.Now.AddSeconds(60)
-        While Not done.Wait(100)
+        While Not posted.Done.Wait(100)
             If Date.Now > until Then log.Add("timeout") : Exit While
             Dim top = TopForm()
             If top Is Nothing OrElse top Is lastTop Then Continue While
@@ -73,7 +86,7 @@ Friend Module UiUser
             Catch ex As InvalidOperationException
             End Try
         End While
-        If failure IsNot Nothing Then log.Add("exception: " & failure.Message)
+        If posted.Failure IsNot Nothing Then log.Add("exception: " & posted.Failure.Message)
         Return log
     End Function
 
