@@ -11,18 +11,17 @@ Public Class SharedDataTests
     <Fact>
     Public Sub ID_ACL_gives_org_number_and_level_from_wfp_ACL_ALL_SEL()
         C_Data.ExecuteSQL("INSERT INTO ACL (ACL, ID_ACL_0, ID_ACL_1, ID_ACL_2, ID_ACL_3) VALUES (N'1;7;2', NULL, NULL, 5, 9), (N'1;7;9', NULL, NULL, NULL, NULL)")
-        C_Data.ExecuteSQL("DROP PROCEDURE wfp_ACL_ALL_SEL")
-        C_SharedData.ID_ACL = 1
-        Assert.Equal("0", C_SharedData.T_ORG_EINHNR)
-        Assert.Equal(-1, C_SharedData.ACL_ActualLevel)
-
-        TestDb.RunBatches(TestDb.Procs.Substring(0, TestDb.Procs.IndexOf("GO")))
         C_SharedData.ID_ACL = 1
         Assert.Equal("1;7;2", C_SharedData.T_ORG_EINHNR)
         Assert.Equal(2, C_SharedData.ACL_ActualLevel)
         C_SharedData.ID_ACL = 2
         Assert.Equal(4, C_SharedData.ACL_ActualLevel)
         C_SharedData.ID_ACL = 99
+        Assert.Equal("0", C_SharedData.T_ORG_EINHNR)
+        Assert.Equal(-1, C_SharedData.ACL_ActualLevel)
+
+        C_Data.ExecuteSQL("DROP PROCEDURE wfp_ACL_ALL_SEL")
+        C_SharedData.ID_ACL = 1
         Assert.Equal("0", C_SharedData.T_ORG_EINHNR)
         Assert.Equal(-1, C_SharedData.ACL_ActualLevel)
     End Sub

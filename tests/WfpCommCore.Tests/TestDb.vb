@@ -8,16 +8,9 @@ Imports WfpDALCore
 
 ''' <summary>
 ''' A fresh SQLite stand-in database per test (a temp folder named in a temp ini file) holding
-''' Schema.sql and the procedures the suite's database has for users, ACLs and rights; and the user's
-''' answers to message boxes.
+''' Schema.sql; and the user's answers to message boxes.
 ''' </summary>
 Friend Module TestDb
-    Public Const Procs As String =
-        "CREATE PROCEDURE wfp_ACL_ALL_SEL @ID_ACL INT AS SELECT ACL, ID_ACL_0, ID_ACL_1, ID_ACL_2, ID_ACL_3 FROM ACL WHERE ID = @ID_ACL" & vbCrLf & "GO" & vbCrLf &
-        "CREATE PROCEDURE wfp_USERS_SEL @ID_USERS INT AS SELECT * FROM USERS WHERE ID = @ID_USERS" & vbCrLf & "GO" & vbCrLf &
-        "CREATE PROCEDURE wfp_USERS_ACL_TREEVIEW_READ @ID_USERS INT, @ID_ACL INT AS SELECT NODE_TAG FROM USERS_ACL_TREEVIEW WHERE ID_USERS = @ID_USERS AND ID_ACL = @ID_ACL AND WRITABLE = 1" & vbCrLf & "GO" & vbCrLf &
-        "CREATE PROCEDURE wfp_USERS_ACL_TREEVIEW_VISIBLE @ID_USERS INT, @ID_ACL INT AS SELECT NODE_TAG FROM USERS_ACL_TREEVIEW WHERE ID_USERS = @ID_USERS AND ID_ACL = @ID_ACL AND HIDDEN = 1" & vbCrLf
-
     Public Sub Reset()
         C_Data.CloseConnection()
         Dim root = Path.Combine(Path.GetTempPath, "WfpCommCore.Tests")
@@ -28,7 +21,6 @@ Friend Module TestDb
         C_ConnStr.ConnectionIndex = 0
         C_ConnStr.ConnStr_Save("Data Source=" & dir & ";Initial Catalog=WfpTest")
         RunBatches(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema.sql")))
-        RunBatches(Procs)
     End Sub
 
     Public Sub RunBatches(ByVal sql As String)
