@@ -693,7 +693,7 @@ Public Class C_Reinstall
             Dim objReader As New StreamReader(DbScriptFilename)
             Dim DBScriptText = objReader.ReadToEnd
             objReader.Close()
-            DBScriptText = Replace(DBScriptText, "go" & vbNewLine, "GO")
+            DBScriptText = Replace(DBScriptText, "go" & vbNewLine, "GO" & vbNewLine)
             If DBScriptText <> "" Then
                 ' The wait form is closed on both exits: after an error and at the end.
                 DevExpress.XtraSplashScreen.SplashScreenManager.ShowForm(New DevExpress.XtraWaitForm.WaitForm, GetType(ValvaLia.WaitForm), True, True, False)

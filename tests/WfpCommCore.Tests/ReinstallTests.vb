@@ -35,12 +35,12 @@ Public Class ReinstallTests
     End Function
 
     <Fact>
-    Public Sub RunReinstal_runs_the_newer_scripts_batch_by_batch_and_records_the_version()
+    Public Sub RunReinstal_runs_the_newer_scripts_batch_by_batch_at_GO_or_go_and_records_the_version()
         Assert.Equal("", C_Reinstall.ReadLastVersion)
         C_Data.ExecuteSQL("INSERT INTO OPTIONEN (PROPERTY_NAME, TEXT_VALUE) VALUES (N'INSTALL_VERSION', N'1.3.0.0'), (N'INSTALL_VERSION', N'1.4.0.0')")
         Assert.Equal("1.4.0.0", C_Reinstall.ReadLastVersion)
         Scripts("1400_WfpNG.sql", "not run: older than the database",
-                "1401_WfpNG.sql", "CREATE TABLE T_A (V NVARCHAR(10))" & vbLf & "GO" & vbLf & "INSERT INTO T_A (V) VALUES (N'a')" & vbLf & "GO" & vbLf,
+                "1401_WfpNG.sql", "CREATE TABLE T_A (V NVARCHAR(10))" & vbLf & "go" & vbLf & "INSERT INTO T_A (V) VALUES (N'a')" & vbLf & "GO" & vbLf,
                 "1402_WfpNG.sql", "INSERT INTO T_A (V) VALUES (N'b')" & vbLf,
                 "1403_Other.sql", "not run: other product")
         Dim ok As Boolean
