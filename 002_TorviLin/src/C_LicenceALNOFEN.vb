@@ -86,7 +86,11 @@ Public Class C_LicenceALNOFEN
         Dim strLizeKey As String = C_XML.IniXmlConfigUser("LizenzKey")
         Dim cDES As New C_Simple3Des(Mid(strLizeKey, 6, 3) & "ALNOFEN")
 
-        Return cDES.DecryptData(C_XML.IniXmlConfigUser("AppKey"))
+        ' An AppKey that can't be decrypted gives "", which no company name matches.
+        Try
+            Return cDES.DecryptData(C_XML.IniXmlConfigUser("AppKey"))
+        Catch ex As CryptographicException
+        End Try
 
     End Function
 

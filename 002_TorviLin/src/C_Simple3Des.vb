@@ -70,7 +70,7 @@ Public NotInheritable Class C_Simple3Des
             Return Encoding.Unicode.GetString(ms.ToArray())
 
         Catch e As System.Exception
-            Return "The data could not be decrypted !!!"
+            Throw New CryptographicException("The data could not be decrypted !!!", e)
         End Try
     End Function
 End Class

@@ -89,4 +89,18 @@ Public Class LicenceTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub MadeUpStoredValues_ThatCannotBeDecrypted_FailTheCheck_AndAreCleared()
+        IniWithService()
+        C_XML.SaveXmlConfigUser("LizenzKey", "12345-678-MADEUP")
+        C_XML.SaveXmlConfigUser("AppKey", "bm90IGEga2V5")
+        C_XML.SaveXmlConfigUser("FirmaName", "bm90IGEgbmFtZQ==")
+        Dim key = "", name = "", st = "", plz = "", ort = ""
+        Assert.False(New C_LicenceALNOFEN().Lizenz(key, name, st, plz, ort))
+        Assert.Equal("The data could not be decrypted.", name)
+        For Each k In {"LizenzKey", "AppKey", "FirmaName"}
+            Assert.Equal("", C_XML.IniXmlConfigUser(k))
+        Next
+    End Sub
+
 End Class
