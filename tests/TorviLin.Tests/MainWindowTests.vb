@@ -300,9 +300,16 @@ Public Class MainWindowTests
                                                                                                  End Sub))
     End Sub
 
-    ''' <summary>T14: a start in ACTION1 opens the first script and edits its first row; the marker is dragged; saved; cancelled; a row without GEO.</summary>
+    ''' <summary>T14: a start in ACTION1 opens the first script (the example's too) and edits its first row; the marker is dragged; saved; cancelled; a row without GEO.</summary>
     <Fact>
     Public Sub T14_PositionEditing()
+        ' the example's first script, Alle_Objekte, can be edited
+        Open(ActionMode.EditMode, Nothing)
+        Assert.Empty(Ui(Sub()
+                            Pump()
+                            Assert.Equal({False, True}, {F.bbiBearbeiten.Enabled, F.bbiSpeichern.Enabled})
+                            Assert.Equal("Alle_Objekte|Lager Nord", Uc.dpGrid.Text & "|" & Row())
+                        End Sub))
         Dim d = Path.Combine(Path.GetTempPath, "TorviLinSql_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(d)
         File.Copy(RepoPath("002_TorviLin/example/SQLScript/Mein_Standort.sql"), Path.Combine(d, "Mein_Standort.sql"))
