@@ -331,6 +331,7 @@ Public Class C_MailClient
                         Else
                             ' save all attachments to allow all emails ro be send
                             Dim allQttachemnts As New List(Of String)
+                            Dim wholeMailData As C_MailData = _mailData
 
                             For index = 0 To dataList.Count - 1
                                 ' _mailData is replaced by each part, because CreateMailContent
@@ -347,8 +348,9 @@ Public Class C_MailClient
                                     sended = Send_Client_Net(CreateMailContent)
                                 End If
                                 ' The first failed part stops the loop. Earlier parts have already
-                                ' gone out, and _mailData is left at the failed part.
+                                ' gone out, and _mailData is set back to the whole mail.
                                 If Not sended Then
+                                    _mailData = wholeMailData
                                     Return False
                                 End If
                             Next
@@ -361,6 +363,8 @@ Public Class C_MailClient
                             If sended Then
                                 RaiseEvent OnEmailSended(_mailData, True, "")
                             End If
+                            ' The whole mail is set back, so a later SendEmail splits it again.
+                            _mailData = wholeMailData
                             Return sended
                         End If
                     End If
@@ -380,8 +384,8 @@ Public Class C_MailClient
             newList.Add(pDataItem)
             Return newList
         End If
-        ' The first part is always added. It can stay without attachments when the first existing
-        ' file already reaches the limit alone.
+        ' The first part is always added. It takes the first existing file even when that file
+        ' reaches the limit alone.
         Dim firstData As C_MailData = pDataItem.CopyValues
         firstData.MailAttachment = New List(Of String)
         newList.Add(firstData)
@@ -400,8 +404,8 @@ Public Class C_MailClient
                 ' Int64.
                 attFilesize = FileLen(fileName) / 1024
                 Dim bandleEmail As Boolean = False
-                ' A file that reaches the limit on its own always starts a new part, and that part
-                ' holds only this file unless later files still fit.
+                ' A file that reaches the limit on its own starts a new part (unless the current part
+                ' is still empty), and that part holds only this file unless later files still fit.
                 If attFilesize >= MaxSize Then
                     bandleEmail = True
                 ElseIf currenttotsize + attFilesize >= MaxSize Then
@@ -409,7 +413,7 @@ Public Class C_MailClient
                 End If
                 ' The counter is reset and then this file's size is added to it, so the new part
                 ' starts with this attachment counted.
-                If bandleEmail Then
+                If bandleEmail AndAlso newList.Item(newList.Count - 1).MailAttachment.Count > 0 Then
                     Dim newData As C_MailData = pDataItem.CopyValues
                     newData.MailAttachment = New List(Of String)
                     newList.Add(newData)
@@ -510,13 +514,17 @@ Public Class C_MailClient
             End If
         Next
 
-        ' The body is always sent as HTML. For plain text only CRLF pairs become <br>, and lone LF
-        ' characters stay as they are.
+        ' The body is always sent as HTML. With IsBodyView it is the content of MailBodyView, as
+        ' for EWS. For plain text only CRLF pairs become <br>, and lone LF characters stay as they are.
         Dim graphBodyType As String = "HTML"
         Dim bodyContent As String = _mailData.MailBody
         If _mailData.IsBodyView Then
             graphBodyType = "HTML"
-            bodyContent = _mailData.MailBody
+            ' The reader is not disposed and the stream is rewound, so pMsg can still write the view
+            ' for the EML copy.
+            _mailData.MailBodyView.ContentStream.Position = 0
+            bodyContent = New StreamReader(_mailData.MailBodyView.ContentStream).ReadToEnd
+            _mailData.MailBodyView.ContentStream.Position = 0
         Else
             graphBodyType = "HTML"
             bodyContent = Replace(_mailData.MailBody, vbCrLf, "<br>")
@@ -661,16 +669,14 @@ Public Class C_MailClient
 
         Try
             emailClient.Send(pMsg)
+            CleaErrors()
             ' The EML copy is written before pMsg.Dispose, because disposing the message also
             ' disposes its attachment streams.
             If _mailData.MailEmlFilePath <> "" Then
                 SaveMsgFile(pMsg, _mailData.MailEmlFilePath, False)
             End If
-            pMsg.Dispose()
-            emailClient.Dispose()
             Send_Client_Net = True
 
-            CleaErrors()
         Catch exSMTP As SmtpException
             AddErrorMsg("Net.Smtp Fehler: " & vbCrLf & vbCrLf & exSMTP.ToString())
             RaiseEvent OnEmailSended(_mailData, False, exSMTP.Message)
@@ -679,6 +685,9 @@ Public Class C_MailClient
             AddErrorMsg("Net. Fehler: " & vbCrLf & vbCrLf & ex.ToString())
             RaiseEvent OnEmailSended(_mailData, False, ex.Message)
 
+        Finally
+            pMsg.Dispose()
+            emailClient.Dispose()
         End Try
 
 
@@ -928,8 +937,8 @@ Public Class C_MailClient
     End Function
 
     ''' <summary>
-    ''' Returns "" on success. Otherwise returns the error body or the exception message, after
-    ''' adding it to the errors.
+    ''' Returns "" on success. Otherwise returns the error body (the status when the body is empty)
+    ''' or the exception message, after adding it to the errors.
     ''' </summary>
     Private Async Function SendMailViaGraphApiAsync(accessToken As String, messageObject As Object) As Task(Of String)
         Try
@@ -960,7 +969,7 @@ Public Class C_MailClient
                     Dim body = Await response.Content.ReadAsStringAsync()
                     Console.WriteLine($"SendMail Error ({response.StatusCode}): {body}")
                     AddErrorMsg($"Graph API Error ({response.StatusCode}): {body}")
-                    Return body
+                    Return If(body <> "", body, response.StatusCode.ToString())
                 End If
             End Using
         Catch ex As Exception
@@ -1010,10 +1019,10 @@ Public Class C_MailClient
                 Send_Client_Graph = (returnString = "")
 
                 If Send_Client_Graph Then
+                    CleaErrors()
                     If _mailData.MailEmlFilePath <> "" Then
                         SaveMsgFile(pMsg, _mailData.MailEmlFilePath, False)
                     End If
-                    CleaErrors()
                 Else
                     AddErrorMsg("Graph-Send Fehler: Email could not be sent")
                     RaiseEvent OnEmailSended(_mailData, False, $"Graph-Send Fehler: {returnString}")
@@ -1133,12 +1142,12 @@ Public Class C_MailClient
                 ' The EML copy is saved before Disconnect. An error while saving it is recorded by
                 ' SaveMsgFile and does not turn the result into a failure.
                 mailkitClient.Send(mailkitMsg)
+                CleaErrors()
                 If _mailData.MailEmlFilePath <> "" Then
                     SaveMsgFile(pMsg, _mailData.MailEmlFilePath, False)
                 End If
                 ' True sends QUIT before the connection closes.
                 mailkitClient.Disconnect(True)
-                CleaErrors()
                 Return True
 
             Catch exSMTP As SmtpCommandException
