@@ -63,9 +63,9 @@ Public Class C_Rights
             Tab = Nothing
         Else
             If Not _bolFillarrlNodeVisible Then IsNodeVisible("")
-            ' True only when the tag is absent from the rows this procedure returned; same exact,
+            ' True only when the tag is among the visible nodes this procedure returned; same exact,
             ' case-sensitive match.
-            functionReturnValue = Not _arrlNodeVisible.Contains(NodeTag)
+            functionReturnValue = _arrlNodeVisible.Contains(NodeTag)
         End If
         Return functionReturnValue
     End Function

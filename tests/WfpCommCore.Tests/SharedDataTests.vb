@@ -98,6 +98,7 @@ Public Class SharedDataTests
         Assert.True(C_Rights.IsNodeReadOnly("nbiAdmin"))
         Assert.True(C_Rights.IsNodeVisible("nbiKarte"))
         Assert.False(C_Rights.IsNodeVisible("nbiBericht"))
+        Assert.False(C_Rights.IsNodeVisible("nbiAdmin"))
 
         ' The lists stay until reloaded; then the deputy's rights count.
         C_SharedData.ID_USER_VERTRETER = 2
