@@ -394,10 +394,9 @@ Friend Class AppMgr
                     End If
                 ElseIf Str(j).Contains("Integrated Security") Or Str(j).Contains("Trusted_Connection") Then
                     If Str(j).Split("=").Count > 1 Then
-                        ' The text is converted implicitly to Boolean. True/False work, but a
-                        ' value such as SSPI raises an error that ERR_Renamed turns into a
-                        ' message.
-                        Sicherheit = Str(j).Split("=")(1)
+                        ' True, SSPI and yes (in any case, with spaces around) mean integrated
+                        ' security.
+                        Sicherheit = {"TRUE", "SSPI", "YES"}.Contains(Str(j).Split("=")(1).Trim.ToUpper)
                     End If
                 End If
             Next
@@ -440,9 +439,8 @@ ERR_Renamed:
 
     ''' <summary>
     ''' The checks run in this order: non-empty string, database present, then credentials. User ID
-    ''' and password are both required unless Integrated Security or Trusted_Connection equals
-    ''' "true". "Trusted_Connection=yes" therefore still needs credentials. Finally Instance must
-    ''' return an object.
+    ''' and password are both required unless Integrated Security or Trusted_Connection is "true",
+    ''' "sspi" or "yes" (in any case, with spaces around). Finally Instance must return an object.
     ''' </summary>
     Private Shared Function CheckConnection() As Boolean
         CheckConnection = False
@@ -467,7 +465,7 @@ ERR_Renamed:
                         DatabaseGiven = True
                     End If
                 ElseIf Str(i).ToUpper.Contains("Integrated Security".ToUpper) Or Str(i).ToUpper.Contains("Trusted_Connection".ToUpper) Then
-                    If Str(i).Split("=").Count > 1 AndAlso Str(i).Split("=")(1).ToLower = "true" Then
+                    If Str(i).Split("=").Count > 1 AndAlso {"true", "sspi", "yes"}.Contains(Str(i).Split("=")(1).Trim.ToLower) Then
                         SecurityAuth = True
                     End If
                 End If

@@ -41,7 +41,8 @@ Public Class C_ConfigWorkspace
         Dim configWorkspace = New FormWorkspace()
         Dim configurationObjekt = getConfiguration()
         If IO.File.Exists(pathConfigJson) AndAlso configurationObjekt IsNot Nothing Then
-            configWorkspace = getWorkspace(cfgWorkspace.Path)
+            ' The entry of the configuration that is written below, so that the changes reach the file.
+            configWorkspace = If(configurationObjekt.ConfigWorkspace.FirstOrDefault(Function(w) w.Path = cfgWorkspace.Path), New FormWorkspace())
         End If
 
         If configurationObjekt Is Nothing Then configurationObjekt = New FormConfiguration()

@@ -80,7 +80,8 @@ Public Class C_Map
             End If
         Else
             Try
-                Return Color.FromName(pColorName)
+                ' An unknown name gives no known colour, and then pDefColor is returned.
+                If Color.FromName(pColorName).IsKnownColor Then Return Color.FromName(pColorName)
 
             Catch ex As Exception
                 Return pDefColor
@@ -861,12 +862,12 @@ Public Class C_Map
         Dim originLng As Double = centerPoint.Lng
         Dim originLat As Double = centerPoint.Lat
 
-        ' This is the shoelace sum over consecutive vertex pairs. Only consecutive pairs are
-        ' summed, so the ring counts as closed only when the last point repeats the first.
-        ' Example: a closed 1 m square (0,0),(1,0),(1,1),(0,1),(0,0) gives terms 0, 1, 1, 0, so
-        ' the sum is 2 and the area is 0.5 × 2 = 1 m².
-        For i As Integer = 1 To points.Count - 1
-            Dim currPoint As PointLatLng = points(i)
+        ' This is the shoelace sum over consecutive vertex pairs, the last point paired with the
+        ' first, so an open ring is closed (a closed one adds a zero term).
+        ' Example: a 1 m square (0,0),(1,0),(1,1),(0,1) gives terms 0, 1, 1, 0, so the sum is 2 and
+        ' the area is 0.5 × 2 = 1 m².
+        For i As Integer = 1 To points.Count
+            Dim currPoint As PointLatLng = points(i Mod points.Count)
 
             ' Berechnung der Distanzen in Metern
             Dim dxPrev As Double = (prevPoint.Lng - originLng) * 111319.490793273580144057349663934 * Math.Cos(originLat * Math.PI / 180)

@@ -36,6 +36,7 @@ Public Class F_About
         AddHandler tmr.Tick, AddressOf tmr_Tick
         tmr.Start()
         Me.ShowDialog()
+        tmr.Dispose()
 
         Run = True
         ' Disposed here, so each Run needs a new F_About; Run always returns True.

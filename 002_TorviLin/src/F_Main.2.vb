@@ -282,6 +282,10 @@ Partial Public Class F_Main
     ''' </summary>
     Private Sub ModifyReportsList()
 
+        ' The entries of the last script leave the bar manager with their links.
+        For Each lnk As BarItemLink In pmReportSQL.ItemLinks
+            rcMain.Manager.Items.Remove(lnk.Item)
+        Next
         pmReportSQL.ItemLinks.Clear()
 
         Dim strSQLFullName As String = ""

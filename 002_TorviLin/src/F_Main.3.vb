@@ -298,6 +298,7 @@ Partial Public Class F_Main
                     img.Save(fDlg.FileName, If(fDlg.FileName.ToLower.EndsWith(".bmp"), Imaging.ImageFormat.Bmp, If(fDlg.FileName.ToLower.EndsWith(".png"), Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg)))
                     C_MssgBox.ucMssgBox("Karte gespeicherte: " & fDlg.FileName, ucMssgBoxTyp.Information, "", "")
                 End If
+                img.Dispose()
             End If
         Catch ex As Exception
             C_MssgBox.ucMssgBox("Fehler: " & vbNewLine & ex.Message & "", ucMssgBoxTyp.Fehler, "", "")
@@ -334,6 +335,8 @@ Partial Public Class F_Main
             rSQL = doc
             ReportFrm.ShowDialog()
             ReportFrm.Dispose()
+            rSQL.Dispose()
+            GMapImage?.Dispose()
 
             ModifyReportsList()
 
@@ -426,7 +429,9 @@ Partial Public Class F_Main
                     Where (CType(m.Tag, MarkerTag).ID_TABLE = RowHandle)
                     Select m)
 
-                If Markers IsNot Nothing Then
+                ' A record without a marker (a line, a polygon, or a position not drawn) keeps the map
+                ' where it is.
+                If Markers.FirstOrDefault IsNot Nothing Then
                     MapControl.Position = Markers.FirstOrDefault.Position
                 End If
             End If

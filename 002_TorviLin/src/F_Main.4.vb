@@ -242,34 +242,39 @@ Partial Public Class F_Main
 
         Dim bitmapImage As New Bitmap(16, 16, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
         Dim graphicsImage As Graphics = Graphics.FromImage(bitmapImage)
+        ' The shapes are laid out in the square from 88 to 112 (24 wide, centre 100): it is scaled
+        ' onto the 16 x 16 bitmap.
+        graphicsImage.ScaleTransform(16 / 24, 16 / 24)
+        graphicsImage.TranslateTransform(-88, -88)
 
         Const w As Double = 88
         Const h As Double = 88
         Select Case typ
             Case CType(ItemStyle.CircleFill, Integer)
                 ' Fill an ellipse on the Image object:
-                graphicsImage.FillEllipse(New SolidBrush(Color.Red), New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
+                graphicsImage.FillEllipse(Brushes.Red, New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
 
             Case CType(ItemStyle.CircleDraw, Integer)
                 ' Draw a ellipse on the Image object:
-                graphicsImage.DrawEllipse(New Pen(Color.Red), New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
+                graphicsImage.DrawEllipse(Pens.Red, New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
 
             Case CType(ItemStyle.RectangleFill, Integer)
                 ' Fill a rectangle on the Image object:
-                graphicsImage.FillRectangle(New SolidBrush(Color.Red), New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
+                graphicsImage.FillRectangle(Brushes.Red, New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
 
             Case CType(ItemStyle.RectangleDraw, Integer)
                 ' Draw a rectangle on the Image object:
-                graphicsImage.DrawRectangle(New Pen(Color.Red), New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
+                graphicsImage.DrawRectangle(Pens.Red, New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
 
             Case CType(ItemStyle.TriangleFill, Integer)
                 ' Fill a triangle on the Image object:
                 Dim spt As Point() = {New Point(100, 100), New Point(100 + Convert.ToInt32(12.0), 100 + Convert.ToInt32(12.0)), New Point(100 - Convert.ToInt32(12.0), 100 + Convert.ToInt32(12.0))}
-                graphicsImage.FillPolygon(New SolidBrush(Color.Red), spt)
+                graphicsImage.FillPolygon(Brushes.Red, spt)
 
         End Select
 
         ' An unmatched typ returns the bitmap with nothing drawn on it.
+        graphicsImage.Dispose()
         Return bitmapImage
 
     End Function

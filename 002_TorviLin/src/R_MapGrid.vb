@@ -61,9 +61,10 @@ Public Class R_MapGrid
         groupHeaderBand.Height = 25
         groupHeaderBand.RepeatEveryPage = True
 
-        ' Create a label to display a grouping key value.
+        ' Create a label to display a grouping key value. With no data source given, it binds through
+        ' the report's DataSource and DataMember, as the table cells do.
         Dim label As New XRLabel()
-        label.DataBindings.Add("Text", DataSource, gridColumn.FieldName)
+        label.DataBindings.Add("Text", Nothing, gridColumn.FieldName)
         label.Size = New Drawing.Size(300, 25)
         label.Location = New Drawing.Point(0 + i * 20, 0)
         label.BackColor = Drawing.Color.Beige
@@ -87,9 +88,10 @@ Public Class R_MapGrid
     Public Sub InitTables(ByVal columns As ArrayList)
 
         Dim columnAnzahl As Integer = columns.Count
+        ' No column left for the table (all grouped or hidden): the report has no tables.
+        If columnAnzahl = 0 Then Exit Sub
         Dim gesamtbreite As Integer = PageWidth - (Margins.Left + Margins.Right)
-        ' Columns must not be empty, or the integer division fails. Example: 827 - (50 + 50) = 727
-        ' wide; 4 columns give 181 each, leaving 3 units unused.
+        ' Example: 827 - (50 + 50) = 727 wide; 4 columns give 181 each, leaving 3 units unused.
         Dim einzelbreite As Integer = gesamtbreite \ columnAnzahl
 
         Dim myTable As New XRTable

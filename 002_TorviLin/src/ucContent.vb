@@ -127,6 +127,7 @@ Public Class ucContent
         Dim strTemp As String = ""
 
         strTemp = srd.ReadToEnd()
+        srd.Close()
 
         ' A file that is empty or only whitespace leaves the grid cleared, with no message.
         If Trim(strTemp) = "" Then Exit Sub

@@ -112,6 +112,11 @@ Public Class MainWindowTests
                Script("Zonen_nur_WKT")
                Assert.Equal("0/1/1", Geo())
                Assert.True(Near(Uc.GetGeoOveraly.Polygons(0).Points(0), 48.25, 14.3))
+               ' the area of an open ring of 0.01° x 0.01° at 48.255° N, and a generated marker image (a filled circle)
+               Dim ring = {New PointLatLng(48.25, 14.3), New PointLatLng(48.25, 14.31), New PointLatLng(48.26, 14.31), New PointLatLng(48.26, 14.3)}.ToList
+               Assert.InRange(New C_Map().GetPolygonArea(ring), 825000, 825200)
+               Dim img = CType(GetType(F_Main).GetMethod("GenerateMarekerImage", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(F, {CStr(ItemStyle.CircleFill)}), Bitmap)
+               Assert.Equal(Color.Red.ToArgb, img.GetPixel(8, 8).ToArgb)
            End Sub)
     End Sub
 
@@ -303,13 +308,17 @@ Public Class MainWindowTests
     ''' <summary>T14: a start in ACTION1 opens the first script (the example's too) and edits its first row; the marker is dragged; saved; cancelled; a row without GEO.</summary>
     <Fact>
     Public Sub T14_PositionEditing()
-        ' the example's first script, Alle_Objekte, can be edited
+        ' the example's first script, Alle_Objekte, can be edited; so can its line, which has no marker
         Open(ActionMode.EditMode, Nothing)
-        Assert.Empty(Ui(Sub()
-                            Pump()
-                            Assert.Equal({False, True}, {F.bbiBearbeiten.Enabled, F.bbiSpeichern.Enabled})
-                            Assert.Equal("Alle_Objekte|Lager Nord", Uc.dpGrid.Text & "|" & Row())
-                        End Sub))
+        Assert.Equal({"Aktion erfolgreich beendet."}, Ui(Sub()
+                                                              Pump()
+                                                              Assert.Equal({False, True}, {F.bbiBearbeiten.Enabled, F.bbiSpeichern.Enabled})
+                                                              Assert.Equal("Alle_Objekte|Lager Nord", Uc.dpGrid.Text & "|" & Row())
+                                                              F.bbiSpeichern.PerformClick()
+                                                              Uc.gvMain.FocusedRowHandle = 3
+                                                              F.bbiBearbeiten.PerformClick()
+                                                              Assert.Equal({"Leitung A", "False", "True"}, {Row(), F.bbiBearbeiten.Enabled.ToString, F.bbiSpeichern.Enabled.ToString})
+                                                          End Sub))
         Dim d = Path.Combine(Path.GetTempPath, "TorviLinSql_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(d)
         File.Copy(RepoPath("002_TorviLin/example/SQLScript/Mein_Standort.sql"), Path.Combine(d, "Mein_Standort.sql"))

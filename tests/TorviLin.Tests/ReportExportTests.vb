@@ -180,6 +180,10 @@ Public Class ReportExportTests
         Assert.Equal({"BEZEICHNUNG"}, cells)
         Assert.NotNull(map)
         Assert.Equal(1, pages)
+        ' every visible column grouped: the groups and the map, no table
+        Ui(Sub() f.ucMain.gvMain.Columns("BEZEICHNUNG").GroupIndex = 1)
+        WhenShown(Of PrintPreviewRibbonFormEx)(Sub() f.bbiReport.PerformClick(), Sub(w) groups = Shown(w).Bands.OfType(Of GroupHeaderBand).SelectMany(Function(b) b.GroupFields).Select(Function(g) g.FieldName).ToArray)
+        Assert.Equal({"BEZEICHNUNG", "GRUPPE"}, groups.OrderBy(Function(g) g))
     End Sub
 
     ''' <summary>

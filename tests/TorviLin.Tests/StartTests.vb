@@ -54,7 +54,8 @@ Public Class StartTests
 
     <Fact>
     Public Sub SeveralConnections_OpenTheChoice_OneIsTakenAsItIs()
-        Dim ini = NewIni("Data Source={dir}/fehlt;Initial Catalog=A;Integrated Security=True", DbConn)
+        ' Windows authentication written as SSPI or yes, with spaces too, counts as integrated security
+        Dim ini = NewIni("Data Source={dir}/fehlt;Initial Catalog=A;Integrated Security=SSPI", DbConn.Replace("Integrated Security=True", "Integrated Security = yes"))
         Dim choose = Answer("GridHelp", Sub(f)
                                             Dim grid = CType(f.Controls.Find("dgvGrid", True)(0), DataGridView)
                                             grid.CurrentCell = grid.Rows(1).Cells(0)

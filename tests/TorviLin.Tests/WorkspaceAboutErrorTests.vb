@@ -26,12 +26,14 @@ Public Class WorkspaceAboutErrorTests
             Assert.Equal("Aktuelles Modell: Keine Modelle", f.bsiWorkspaceModel.Caption)
             Ui(Sub()
                    ReportExportTests.OpenScript(f, "Leitungen_und_Zonen")
-                   f.nbcMain.OptionsNavPane.NavPaneState = NavPaneState.Expanded
-                   ' what the workspace menu's "save" entry does with the name the user types
-                   f.wmGeo.CaptureWorkspace("Netzansicht")
-                   f.wmGeo.SaveWorkspace("Netzansicht", Path.Combine(f.bwmSpace.WorkspacesPath, "Netzansicht.xml"))
+                   ' what the workspace menu's "save" entry does with the name the user types, twice: the second save updates the entry
+                   For Each state In {NavPaneState.Collapsed, NavPaneState.Expanded}
+                       f.nbcMain.OptionsNavPane.NavPaneState = state
+                       f.wmGeo.CaptureWorkspace("Netzansicht")
+                       f.wmGeo.SaveWorkspace("Netzansicht", Path.Combine(f.bwmSpace.WorkspacesPath, "Netzansicht.xml"))
+                   Next
                End Sub)
-            Dim saved = JObject.Parse(File.ReadAllText(Path.Combine(templates, "ConfigArbeitsbereich.json")))("ConfigWorkspace")(0)
+            Dim saved = Assert.Single(JObject.Parse(File.ReadAllText(Path.Combine(templates, "ConfigArbeitsbereich.json")))("ConfigWorkspace"))
             Assert.Equal("Netzansicht", CStr(saved("Name")))
             Assert.Equal("{""SelectedLinkName"":""GR_Netz_Leitungen_und_Zonen.sql"",""ActiveGroupName"":""Netz"",""Collapsed"":false}", saved("ConfigNavBar").ToString(Newtonsoft.Json.Formatting.None))
 
