@@ -1,6 +1,5 @@
 Imports System.Security.Cryptography
 Imports System.Text
-Imports Konscious.Security.Cryptography
 
 ''' <summary>
 ''' Handles password encryption/decryption using AES-256-GCM with a SHA-256 key derived from the Master Password.
@@ -102,11 +101,11 @@ Public Class C_PasswordEncryption
 	Public Shared Function getPasswordDecrypt(pEncryptedText As String, pDPAPIEnabled As Boolean, pMasterPassword As String,
 			Optional pLegacyKey As String = "Midetor", Optional pLegacyIv As String = "Midetor_vector") As String
 		'1. already encrypted?
-		If pEncryptedText.StartsWith("ENC2:") Then Return C_PasswordEncryption.DecryptPassword(pEncryptedText.Substring(5), pMasterPassword)
+		If pEncryptedText.StartsWith("ENC2:") Then Return DecryptPassword(pEncryptedText.Substring(5), pMasterPassword)
 
 		'2. DPAPI not active: password is plain text or simple (legacy) encrypted:
 		If pDPAPIEnabled = False Then
-			Dim s = C_PasswordEncryption.DecryptSimple(pEncryptedText, pLegacyKey, pLegacyIv)
+			Dim s = DecryptSimple(pEncryptedText, pLegacyKey, pLegacyIv)
 			If s = "---" Then Return pEncryptedText 'if it was plain text not encrypted
 			Return s
 
@@ -130,9 +129,9 @@ Public Class C_PasswordEncryption
 	Public Shared Function setPasswordEncrypt(pPlainText As String, pDPAPIEnabled As Boolean, pMasterPassword As String,
 			Optional pLegacyKey As String = "Midetor", Optional pLegacyIv As String = "Midetor_vector") As String
 		If pDPAPIEnabled = True Then
-			Return C_PasswordEncryption.EncryptionCode_DPAPI & ":" & EncryptPassword(pPlainText, pMasterPassword)
+			Return EncryptionCode_DPAPI & ":" & EncryptPassword(pPlainText, pMasterPassword)
 		Else
-			Return C_PasswordEncryption.EncryptSimple(pPlainText, pLegacyKey, pLegacyIv)
+			Return EncryptSimple(pPlainText, pLegacyKey, pLegacyIv)
 		End If
 	End Function
 
@@ -153,7 +152,7 @@ Public Class C_PasswordEncryption
 		Dim derivedKey As Byte() = DeriveKey(pMasterPassword)
 
 		'2. Generate random nonce (12 bytes for GCM)
-		Dim nonce(C_PasswordEncryption.AES_GCM_NONCE_SIZE - 1) As Byte
+		Dim nonce(AES_GCM_NONCE_SIZE - 1) As Byte
 		Using rng = RandomNumberGenerator.Create()
 			rng.GetBytes(nonce)
 		End Using
@@ -161,8 +160,8 @@ Public Class C_PasswordEncryption
 		'3. Encrypt using AES-GCM
 		Dim plainBytes As Byte() = Encoding.UTF8.GetBytes(pPlainText)
 		Dim ciphertext(plainBytes.Length - 1) As Byte
-		Dim tag(C_PasswordEncryption.AES_GCM_TAG_SIZE - 1) As Byte
-		Using gcm As New AesGcm(derivedKey, C_PasswordEncryption.AES_GCM_TAG_SIZE)
+		Dim tag(AES_GCM_TAG_SIZE - 1) As Byte
+		Using gcm As New AesGcm(derivedKey, AES_GCM_TAG_SIZE)
 			gcm.Encrypt(nonce, plainBytes, ciphertext, tag)
 		End Using
 
@@ -195,16 +194,16 @@ Public Class C_PasswordEncryption
 		Dim combined As Byte() = Convert.FromBase64String(pEncryptedText)
 
 		'3. Extract nonce, tag, and ciphertext
-		Dim nonce(C_PasswordEncryption.AES_GCM_NONCE_SIZE - 1) As Byte
-		Dim tag(C_PasswordEncryption.AES_GCM_TAG_SIZE - 1) As Byte
-		Dim ciphertext(combined.Length - C_PasswordEncryption.AES_GCM_NONCE_SIZE - C_PasswordEncryption.AES_GCM_TAG_SIZE - 1) As Byte
-		Buffer.BlockCopy(combined, 0, nonce, 0, C_PasswordEncryption.AES_GCM_NONCE_SIZE)
-		Buffer.BlockCopy(combined, C_PasswordEncryption.AES_GCM_NONCE_SIZE, tag, 0, C_PasswordEncryption.AES_GCM_TAG_SIZE)
-		Buffer.BlockCopy(combined, 28, ciphertext, 0, ciphertext.Length)
+		Dim nonce(AES_GCM_NONCE_SIZE - 1) As Byte
+		Dim tag(AES_GCM_TAG_SIZE - 1) As Byte
+		Dim ciphertext(combined.Length - AES_GCM_NONCE_SIZE - AES_GCM_TAG_SIZE - 1) As Byte
+		Buffer.BlockCopy(combined, 0, nonce, 0, AES_GCM_NONCE_SIZE)
+		Buffer.BlockCopy(combined, AES_GCM_NONCE_SIZE, tag, 0, AES_GCM_TAG_SIZE)
+		Buffer.BlockCopy(combined, AES_GCM_NONCE_SIZE + AES_GCM_TAG_SIZE, ciphertext, 0, ciphertext.Length)
 
 		'4. Decrypt using AES-GCM
 		Dim decryptedBytes(ciphertext.Length - 1) As Byte
-		Using gcm As New AesGcm(derivedKey, C_PasswordEncryption.AES_GCM_TAG_SIZE)
+		Using gcm As New AesGcm(derivedKey, AES_GCM_TAG_SIZE)
 			gcm.Decrypt(nonce, ciphertext, tag, decryptedBytes)
 		End Using
 
@@ -221,7 +220,7 @@ Public Class C_PasswordEncryption
 	Public Shared Function CreateVerificationToken(pMasterPassword As String) As String
 		'to verify the Master Password, we encrypt a constant string
 		'=> by this we can check for the correct Master Password, even after restart = before creating the 1st password
-		Return EncryptPassword(C_PasswordEncryption.VERIFICATION_CONSTANT, pMasterPassword)
+		Return EncryptPassword(VERIFICATION_CONSTANT, pMasterPassword)
 	End Function
 
 	''' <summary>
@@ -233,7 +232,7 @@ Public Class C_PasswordEncryption
 	Public Shared Function VerifyMasterPassword(pMasterPassword As String, pVerificationToken As String) As Boolean
 		Try
 			Dim decryptedConstant As String = DecryptPassword(pVerificationToken, pMasterPassword)
-			Return (decryptedConstant = C_PasswordEncryption.VERIFICATION_CONSTANT)
+			Return (decryptedConstant = VERIFICATION_CONSTANT)
 		Catch ex As System.Security.Cryptography.CryptographicException
 			Return False
 		Catch ex As Exception

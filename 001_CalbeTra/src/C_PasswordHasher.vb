@@ -11,14 +11,14 @@ End Class
 Public Class C_PasswordHasher
 	'Version 1 = Old password storage (encrypted with fix password/key + IV), Ver.2 = Argon2...
 
-	Const VERSION_LEGACY As Integer = 1 'Version 1 = Old password storage (C_encrypted with fix password/key + IV)
+	Const VERSION_LEGACY As Integer = 1 'Version 1 = Old password storage (encrypted with fix password/key + IV)
 	Const VERSION_ARGON2 As Integer = 2 'Version 2 = Argon2...
 
 	Public Shared Function CheckPassword(username As String, plainPassword As String, storedHash As String, version As Integer) As PasswordResult
 		Dim result As New PasswordResult()
 
 		Select Case version
-			Case VERSION_LEGACY ' Legacy: SHA256 + BASE64(C_encrypted PW)
+			Case VERSION_LEGACY ' Legacy: SHA256 + BASE64(encrypted PW)
 				result.IsValid = storedHash = c_cryption.encryptPassword(username, plainPassword)
 
 			Case VERSION_ARGON2 ' Argon2id Verification
@@ -31,7 +31,7 @@ Public Class C_PasswordHasher
 		' falls erfolgreich: direkt neu hashen (Upgrade)
 		If result.IsValid AndAlso version = VERSION_LEGACY Then
 			result.NewHash = HashPasswordArgon2(plainPassword)
-			result.NewVersion = 2
+			result.NewVersion = VERSION_ARGON2
 		End If
 
 		Return result

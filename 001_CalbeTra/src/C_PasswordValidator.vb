@@ -1,5 +1,3 @@
-Imports CalbeTra.C_PasswordValidator.PasswordValidationResult
-
 Public Class C_PasswordValidator
 
 	Private ReadOnly _policy As PasswordConfig
