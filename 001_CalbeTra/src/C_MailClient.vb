@@ -88,7 +88,7 @@ Public Class C_MailClient
         Private Shared Function CreateCacheKey(_mailSettings As C_MailConfigaration) As String
             ' Example key: "user@domain|clientId|tenantId". InvalidateCache needs a key in exactly
             ' this format to drop a single entry.
-            Return $"{_mailSettings.SmtpUserName}|{_mailSettings.AplicationClientId}|{_mailSettings.AplicationTenantId}".ToString
+            Return $"{_mailSettings.SmtpUserName}|{_mailSettings.AplicationClientId}|{_mailSettings.AplicationTenantId}"
         End Function
 
         ''' <summary>
@@ -118,9 +118,7 @@ Public Class C_MailClient
                 Dim password As String = _mailSettings.SmtpPassword
 
                 Dim tokenEndpoint As String = $"https://login.microsoftonline.com/{_mailSettings.AplicationTenantId}/oauth2/v2.0/token"
-                Dim scope As String = $"openid;offline_access;https://outlook.office365.com/.default"
-
-                scope = "openid;offline_access;https://outlook.office365.com/IMAP.AccessAsUser.All;https://outlook.office365.com/POP.AccessAsUser.All;https://outlook.office365.com/SMTP.Send"
+                Dim scope As String = "openid;offline_access;https://outlook.office365.com/IMAP.AccessAsUser.All;https://outlook.office365.com/POP.AccessAsUser.All;https://outlook.office365.com/SMTP.Send"
 
                 ' Request token using ROPC: WICHTIG ist hier die richtige Konsolen
                 Dim requestData As New Dictionary(Of String, String) From {
@@ -182,7 +180,6 @@ Public Class C_MailClient
             Try
                 Dim username As String = _mailSettings.SmtpUserName
                 Dim password As String = _mailSettings.SmtpPassword
-                Dim secureString = New NetworkCredential("", password).SecurePassword
                 ' Create confidential client application
                 Dim opt As New PublicClientApplicationOptions
                 opt.ClientId = _mailSettings.AplicationClientId
@@ -330,14 +327,14 @@ Public Class C_MailClient
                             Return False
                         Else
                             ' save all attachments to allow all emails ro be send
-                            Dim allQttachemnts As New List(Of String)
+                            Dim allAttachments As New List(Of String)
                             Dim wholeMailData As C_MailData = _mailData
 
                             For index = 0 To dataList.Count - 1
                                 ' _mailData is replaced by each part, because CreateMailContent
                                 ' and the senders read _mailData rather than a parameter.
                                 _mailData = dataList.Item(index)
-                                allQttachemnts.AddRange(_mailData.MailAttachment)
+                                allAttachments.AddRange(_mailData.MailAttachment)
                                 If _mailSettings.UseSendClientGraph Then
                                     sended = Send_Client_Graph(CreateMailContent)
                                 ElseIf _mailSettings.UseSendClientSMTP Then
@@ -355,7 +352,7 @@ Public Class C_MailClient
                                 End If
                             Next
                             'refresh attachment list
-                            _mailData.MailAttachment = allQttachemnts
+                            _mailData.MailAttachment = allAttachments
 
                             ' By now _mailData is the last part, but its attachment list holds
                             ' every file that was sent. The single success event therefore reports
@@ -444,13 +441,6 @@ Public Class C_MailClient
     ''' SendMailViaGraphApiAsync with camelCase names, and null members are left out.
     ''' </summary>
     Private Function CreateGraphMailContent()
-        Dim MailFrom As String = ""
-        If _mailData.MailFrom <> "" Then
-            MailFrom = _mailData.MailFrom
-        ElseIf _mailSettings.SmtpFrom <> "" Then
-            MailFrom = _mailSettings.SmtpFrom
-        End If
-
         ' To recipients
         Dim toRecipients As New List(Of Object)
         Dim mails As List(Of String) = SplitAddresses(_mailData.MailTo)
@@ -519,14 +509,12 @@ Public Class C_MailClient
         Dim graphBodyType As String = "HTML"
         Dim bodyContent As String = _mailData.MailBody
         If _mailData.IsBodyView Then
-            graphBodyType = "HTML"
             ' The reader is not disposed and the stream is rewound, so pMsg can still write the view
             ' for the EML copy.
             _mailData.MailBodyView.ContentStream.Position = 0
             bodyContent = New StreamReader(_mailData.MailBodyView.ContentStream).ReadToEnd
             _mailData.MailBodyView.ContentStream.Position = 0
         Else
-            graphBodyType = "HTML"
             bodyContent = Replace(_mailData.MailBody, vbCrLf, "<br>")
         End If
 
