@@ -1,8 +1,4 @@
-Imports System.Windows
 Imports System.Windows.Controls
-Imports System.Windows.Ink
-Imports System.Xaml
-
 
 Public Class ucWpfInkCanvas
     ''' <summary>
