@@ -1,11 +1,6 @@
-Imports System.Data.SqlClient
 Imports System.Threading
 Imports System.IO
 Imports WfpDALCore
-Imports WfpDALCore.C_Data
-Imports ValvaLia
-Imports DevExpress.XtraWaitForm
-Imports DevExpress.Utils.DragDrop
 
 ''' <summary>
 ''' Shared helpers that bring the database up to the program version and run customer scripts. All
@@ -619,15 +614,15 @@ Public Class C_Reinstall
                                 MsgConfirmation = True
                             End If
                         End If
-                        ErrInfo = C_Reinstall.RunScript(ReinstallFiles(i))
+                        ErrInfo = RunScript(ReinstallFiles(i))
                     End If
                     ' Collects one INSERT per script, separated by spaces. They run as one batch
                     ' after the transaction has ended.
-                    MsgReinstalScriptError = MsgReinstalScriptError & If(MsgReinstalScriptError = "", "", "  ") & C_Reinstall.InsertLog_InstallScript(ReinstallFiles(i), ErrInfo)
+                    MsgReinstalScriptError = MsgReinstalScriptError & If(MsgReinstalScriptError = "", "", "  ") & InsertLog_InstallScript(ReinstallFiles(i), ErrInfo)
                     If ErrInfo <> "" Then
                         ' On failure the collected text is replaced by the failing script's INSERT
                         ' alone, because the earlier scripts are rolled back together with it.
-                        MsgReinstalScriptError = C_Reinstall.InsertLog_InstallScript(ReinstallFiles(i), ErrInfo)
+                        MsgReinstalScriptError = InsertLog_InstallScript(ReinstallFiles(i), ErrInfo)
                         Exit For
                     Else
                         C_Optionen.SetText("INSTALL_LAST_SCRIPT", ReinstallFiles(i))
@@ -726,7 +721,7 @@ Public Class C_Reinstall
                             ' shows SRV01.
                             RunScript = "DB Script: " & DBScriptName & ", Fehler in " & DBScriptRowNr + 1 & "/" & DBScript.Length & vbNewLine &
                                             "Database: " & C_ConnStr.GetDBName() & vbNewLine &
-                                            "Server: " & Replace(Split(C_Data.GetSqlConnectionString, ";")(0).ToString, "Data Source=", "") & vbNewLine & vbNewLine &
+                                            "Server: " & Replace(Split(C_Data.GetSqlConnectionString, ";")(0), "Data Source=", "") & vbNewLine & vbNewLine &
                                             "Fehlerbeschreibung:" & vbNewLine &
                                             ex.Message & vbNewLine & vbNewLine &
                                             "Command: " & vbNewLine & DBScript(i)
@@ -785,7 +780,7 @@ Public Class C_Reinstall
             ' A file counts as done only with a log row whose FEHLER is 0 or NULL, so a failed
             ' script is tried again on the next call. Apostrophes are doubled to keep the name a
             ' valid SQL literal. The table must already exist here.
-            If CInt(C_Data.Table("SELECT COUNT(ID) AS CNT FROM LOG_INSTALL_SCIPTS WHERE ISNULL(FEHLER,0) = 0 AND SCRIPT_NAME ='" & Replace(GruppenListe(j).ToString, "'", "''") & "'").Rows(0).Item("CNT")) = 0 Then
+            If CInt(C_Data.Table("SELECT COUNT(ID) AS CNT FROM LOG_INSTALL_SCIPTS WHERE ISNULL(FEHLER,0) = 0 AND SCRIPT_NAME ='" & Replace(GruppenListe(j), "'", "''") & "'").Rows(0).Item("CNT")) = 0 Then
                 ' Grows the array by one element per pending file.
                 ReDim Preserve ClientScriptFiles(ClientScriptFiles.Length)
                 ClientScriptFiles(ClientScriptFiles.Length - 1) = GruppenListe(j)
@@ -795,7 +790,7 @@ Public Class C_Reinstall
         If ClientScriptFiles.Length > 0 Then
             For i = 0 To ClientScriptFiles.Length - 1
                 C_Data.BeginTransaction()
-                ClientScriptErr = RunScript(ClientScriptFiles(i).ToString)
+                ClientScriptErr = RunScript(ClientScriptFiles(i))
                 If ClientScriptErr = "" Then
                     C_Data.Commit()
                     ' The log insert follows Commit or Rollback, so the entry is written outside
@@ -807,7 +802,7 @@ Public Class C_Reinstall
                     C_Data.Rollback()
                     ' Logged with FEHLER = 1, so this file is picked up again on the next call.
                     C_Data.ExecuteSQL(InsertLog_InstallScript(ClientScriptFiles(i), ClientScriptErr))
-                    C_MssgBox.ucMssgBox(Application.ProductName + " v.: " & Version & vbNewLine & "Script [" & ClientScriptFiles(i).ToString & "] kann nicht ausgeführt werden - Bitte rufen Sie die Hotline an." & vbNewLine & vbNewLine & ClientScriptErr, ucMssgBoxTyp.Fehler, "", "")
+                    C_MssgBox.ucMssgBox(Application.ProductName + " v.: " & Version & vbNewLine & "Script [" & ClientScriptFiles(i) & "] kann nicht ausgeführt werden - Bitte rufen Sie die Hotline an." & vbNewLine & vbNewLine & ClientScriptErr, ucMssgBoxTyp.Fehler, "", "")
                     ClientScriptRan = False
                     Exit For
                 End If

@@ -293,15 +293,6 @@ Namespace DevExpress.Utils.Animation
     End Class
 End Namespace
 
-Namespace DevExpress.Utils.DragDrop
-    ''' <summary>Drag-and-drop actions (the namespace is imported; nothing is dragged here).</summary>
-    Public Enum DragDropActions
-        None = 0
-        Move = 1
-        Copy = 2
-    End Enum
-End Namespace
-
 Namespace DevExpress.Skins
     ''' <summary>Skins are not drawn: enabling them is accepted and has no effect.</summary>
     Public NotInheritable Class SkinManager
