@@ -9,11 +9,8 @@ Imports DevExpress.XtraNavBar
 Imports DevExpress.XtraNavBar.ViewInfo
 Imports Microsoft.Data.SqlClient
 Imports WfpCommCore
-Imports WfpCommCore.C_Convert
-Imports WfpCommCore.C_Functions
 Imports WfpCommCore.C_MssgBox
 Imports WfpCommCore.C_SharedData
-Imports WfpCommCore.E_Enum
 Imports WfpDALCore
 Imports WfpDALCore.C_Data
 Imports TorviLin.C_Main

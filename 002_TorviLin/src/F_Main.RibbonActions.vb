@@ -9,7 +9,6 @@ Imports WfpControlLibCore
 Imports WfpGeoCore
 Imports WfpGMapCore
 Imports WfpOpenXMLCore
-Imports TorviLinServices
 Imports ValvaLia
 Imports WfpCommCore
 Imports CalbeTra

@@ -1,5 +1,3 @@
-Imports TorviLin.ServiceClient.ligCodeLists
-
 ''' <summary>
 ''' Constants only, so callers read them without creating an instance of this structure.
 ''' </summary>
