@@ -28,10 +28,10 @@ Partial Public Class F_Main
         If ucMain.gvMain.FocusedRowHandle >= 0 Then
             If ucMain.gvMain.GetDataRow(ucMain.gvMain.FocusedRowHandle) IsNot Nothing Then
 
-                Dim strTable As Integer = ucMain.gvMain.GetDataRow(ucMain.gvMain.FocusedRowHandle).Item("ID").ToString
+                Dim intID As Integer = ucMain.gvMain.GetDataRow(ucMain.gvMain.FocusedRowHandle).Item("ID").ToString
                 ' Markers are matched to the row by MarkerTag.ID_TABLE. DirectCast throws if any
                 ' marker in the overlay carries a Tag of another type.
-                Dim markers = From m In ucMain.GetGeoOveraly.Markers Where DirectCast(m.Tag, MarkerTag).ID_TABLE = strTable Select m
+                Dim markers = From m In ucMain.GetGeoOveraly.Markers Where DirectCast(m.Tag, MarkerTag).ID_TABLE = intID Select m
                 Dim mark = markers.FirstOrDefault
 
                 If mark Is Nothing Then
@@ -55,7 +55,7 @@ Partial Public Class F_Main
                     Call C_Data.BeginTransaction()
                     ' The configured procedure must accept parameters named ID, LATITUDE and
                     ' LONGITUDE.
-                    Call C_Data.ExecuteSQL(strSql, C_Data.ParBindInt32("ID", strTable), C_Data.ParBindDec("LATITUDE", 10, 8, newPosition.Lat), C_Data.ParBindDec("LONGITUDE", 10, 8, newPosition.Lng))
+                    Call C_Data.ExecuteSQL(strSql, C_Data.ParBindInt32("ID", intID), C_Data.ParBindDec("LATITUDE", 10, 8, newPosition.Lat), C_Data.ParBindDec("LONGITUDE", 10, 8, newPosition.Lng))
                     Call C_Data.Commit()
                     C_MssgBox.ucMssgBox("Aktion erfolgreich beendet.")
                 Catch ex As Exception
@@ -105,7 +105,7 @@ Partial Public Class F_Main
 
             If Not ucMain.gvMain.GetDataRow(ucMain.gvMain.FocusedRowHandle) Is Nothing Then
 
-                Dim strTable As Integer = ucMain.gvMain.GetDataRow(ucMain.gvMain.FocusedRowHandle).Item("ID").ToString
+                Dim intID As Integer = ucMain.gvMain.GetDataRow(ucMain.gvMain.FocusedRowHandle).Item("ID").ToString
                 Dim strSql As String = C_XML.IniXmlConfigKey("spGeoPositionDel", C_SharedData.IniFilePath)
                 Dim dtExist As DataTable = C_Data.Table(" SELECT  COUNT(name) " & " FROM dbo.sysobjects " & " WHERE   id = OBJECT_ID(N'" & strSql.Replace("'", "''") & "') " & " AND OBJECTPROPERTY(id, N'IsProcedure') = 1 ")
                 If dtExist.Rows(0).Item(0) = 0 Then
@@ -115,7 +115,7 @@ Partial Public Class F_Main
 
                 Try
                     Call C_Data.BeginTransaction()
-                    Call C_Data.ExecuteSQL(strSql, C_Data.ParBindInt32("ID", strTable))
+                    Call C_Data.ExecuteSQL(strSql, C_Data.ParBindInt32("ID", intID))
                     Call C_Data.Commit()
                     C_MssgBox.ucMssgBox("Aktion erfolgreich beendet.")
                 Catch ex As Exception
@@ -247,28 +247,28 @@ Partial Public Class F_Main
         graphicsImage.ScaleTransform(16 / 24, 16 / 24)
         graphicsImage.TranslateTransform(-88, -88)
 
-        Const w As Double = 88
-        Const h As Double = 88
+        Const w As Integer = 88
+        Const h As Integer = 88
         Select Case typ
             Case CType(ItemStyle.CircleFill, Integer)
                 ' Fill an ellipse on the Image object:
-                graphicsImage.FillEllipse(Brushes.Red, New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
+                graphicsImage.FillEllipse(Brushes.Red, New Rectangle(w, h, 24, 24))
 
             Case CType(ItemStyle.CircleDraw, Integer)
                 ' Draw a ellipse on the Image object:
-                graphicsImage.DrawEllipse(Pens.Red, New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
+                graphicsImage.DrawEllipse(Pens.Red, New Rectangle(w, h, 24, 24))
 
             Case CType(ItemStyle.RectangleFill, Integer)
                 ' Fill a rectangle on the Image object:
-                graphicsImage.FillRectangle(Brushes.Red, New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
+                graphicsImage.FillRectangle(Brushes.Red, New Rectangle(w, h, 24, 24))
 
             Case CType(ItemStyle.RectangleDraw, Integer)
                 ' Draw a rectangle on the Image object:
-                graphicsImage.DrawRectangle(Pens.Red, New Rectangle(Convert.ToInt32(w), Convert.ToInt32(h), Convert.ToInt32(24), Convert.ToInt32(24)))
+                graphicsImage.DrawRectangle(Pens.Red, New Rectangle(w, h, 24, 24))
 
             Case CType(ItemStyle.TriangleFill, Integer)
                 ' Fill a triangle on the Image object:
-                Dim spt As Point() = {New Point(100, 100), New Point(100 + Convert.ToInt32(12.0), 100 + Convert.ToInt32(12.0)), New Point(100 - Convert.ToInt32(12.0), 100 + Convert.ToInt32(12.0))}
+                Dim spt As Point() = {New Point(100, 100), New Point(100 + 12, 100 + 12), New Point(100 - 12, 100 + 12)}
                 graphicsImage.FillPolygon(Brushes.Red, spt)
 
         End Select

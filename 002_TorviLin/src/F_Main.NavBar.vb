@@ -148,17 +148,17 @@ Partial Public Class F_Main
     ''' </summary>
     Private Sub LoadWorkspace()
 
-        bwmSpace.WorkspacesPath = Application.StartupPath.ToString & "\Templates_Arbeitsbereich"
+        bwmSpace.WorkspacesPath = Application.StartupPath & "\Templates_Arbeitsbereich"
 
-        If Directory.Exists(Application.StartupPath.ToString & "\Templates_Arbeitsbereich") Then
-            Dim LoadedViews As String() = Directory.GetFiles(Application.StartupPath.ToString & "\Templates_Arbeitsbereich", "*.xml")
+        If Directory.Exists(Application.StartupPath & "\Templates_Arbeitsbereich") Then
+            Dim LoadedViews As String() = Directory.GetFiles(Application.StartupPath & "\Templates_Arbeitsbereich", "*.xml")
             For A As Integer = 0 To LoadedViews.Count - 1
                 Dim f As FileInfo = New FileInfo(LoadedViews(A))
                 wmGeo.LoadWorkspace(Strings.Left(f.Name, f.Name.Length - 4), LoadedViews(A))
             Next
         End If
 
-        bwmSpace.WorkspacesPath = Application.StartupPath.ToString & "\Templates_Arbeitsbereich"
+        bwmSpace.WorkspacesPath = Application.StartupPath & "\Templates_Arbeitsbereich"
         Dim StandardMdl As String = IniXmlConfigKey("StandardArbeitsbereich", IniFilePath)
         If StandardMdl <> "" Then
             If File.Exists(Path.Combine(bwmSpace.WorkspacesPath, StandardMdl & ".xml")) = True Then
@@ -201,16 +201,16 @@ Partial Public Class F_Main
             nbgMain.Expanded = True
 
             'Sub NavBarGroups
-            Dim gc8 As String() = Directory.GetDirectories(SqlScriptDirPath)
-            Array.Sort(gc8)
-            For A As Integer = 0 To gc8.Count - 1
-                Dim di1 As DirectoryInfo = New DirectoryInfo(gc8(A))
+            Dim gcDirs As String() = Directory.GetDirectories(SqlScriptDirPath)
+            Array.Sort(gcDirs)
+            For A As Integer = 0 To gcDirs.Count - 1
+                Dim di1 As DirectoryInfo = New DirectoryInfo(gcDirs(A))
 
                 Dim nbg As NavBarGroup = New NavBarGroup(di1.Name)
                 nbg.Tag = "GR_" & di1.Name
                 nbg.Name = di1.Name
                 nbcMain.Groups.Add(nbg)
-                If Not BuildItems(nbg, gc8(A)) Then
+                If Not BuildItems(nbg, gcDirs(A)) Then
                     nbcMain.Groups.Remove(nbg)
                 End If
 

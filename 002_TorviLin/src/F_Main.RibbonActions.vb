@@ -28,8 +28,6 @@ Imports System.IO
 #Region "Partial Class F_Main"
 Partial Public Class F_Main
     Inherits RibbonForm
-#Region "Designer"
-#End Region
 #Region "Print"
     Private Sub bbiZwischenablage_ItemClick(sender As Object, e As ItemClickEventArgs) Handles bbiZwischenablage.ItemClick
         Try
@@ -329,9 +327,7 @@ Partial Public Class F_Main
                 rSQL.LoadLayout(FileLayout)
             End If
             Dim ReportFrm As New F_R_Preview
-            Dim doc As XtraReport = rSQL
-            ReportFrm.PrintReport(doc)
-            rSQL = doc
+            ReportFrm.PrintReport(rSQL)
             ReportFrm.ShowDialog()
             ReportFrm.Dispose()
             rSQL.Dispose()
@@ -410,22 +406,21 @@ Partial Public Class F_Main
             Next
             EnableEditButtons(False)
 
-            ' The ID column must convert to an Integer, or CInt throws. Despite its name, this
-            ' variable holds the record ID, not a grid row handle.
-            Dim RowHandle As Integer = CInt(ucMain.gvMain.GetDataRow(ucMain.gvMain.FocusedRowHandle)("ID").ToString)
+            ' The ID column must convert to an Integer, or CInt throws.
+            Dim RecordId As Integer = CInt(ucMain.gvMain.GetDataRow(ucMain.gvMain.FocusedRowHandle)("ID").ToString)
             Dim GeoData As String = ucMain.gvMain.GetDataRow(ucMain.gvMain.FocusedRowHandle)("GEO").ToString
             ' A GEO value stored as the text "Null" is treated the same as an empty one. A new
             ' marker is then placed at the current map center.
             If GeoData = "" OrElse GeoData = "Null" Then
                 Dim ucMarker As New C_Map
                 ucMarker.GetGmapMarkerByName(C_XML.IniXmlConfigKey("PintypeOnSelectedLine", C_SharedData.IniFilePath), True)
-                ucMarker.SetPoint(MapControl.Position, "", New MarkerTag("POI", RowHandle, RowHandle, RowHandle, C_XML.IniXmlConfigKey("PintypeOnSelectedLine", C_SharedData.IniFilePath)), ucMain.GetGeoOveraly)
+                ucMarker.SetPoint(MapControl.Position, "", New MarkerTag("POI", RecordId, RecordId, RecordId, C_XML.IniXmlConfigKey("PintypeOnSelectedLine", C_SharedData.IniFilePath)), ucMain.GetGeoOveraly)
             Else
 
                 ' Every geo marker's Tag must be a MarkerTag for this cast. The match is by record
                 ' ID.
                 Dim Markers = (From m As GMapMarker In ucMain.GetGeoOveraly().Markers
-                    Where (CType(m.Tag, MarkerTag).ID_TABLE = RowHandle)
+                    Where (CType(m.Tag, MarkerTag).ID_TABLE = RecordId)
                     Select m)
 
                 ' A record without a marker (a line, a polygon, or a position not drawn) keeps the map
@@ -435,8 +430,8 @@ Partial Public Class F_Main
                 End If
             End If
 
-            ' The action modes are compared by their names, so both enums must use the same member
-            ' name EditMode.
+            ' ActionMode objects are compared by their names, because GetModeByName makes a new
+            ' object for the mode given at the start.
             If C_Main.AlnofenActionMode.ToString = ActionMode.EditMode.ToString Then
                 ' When DetailZoomLevel is empty the zoom is 15. Otherwise the configured text is
                 ' converted to the zoom value, so it must be numeric.

@@ -335,22 +335,22 @@ Public Class ucContent
         ' Materialised with ToList so the matching polygons and routes can be removed from the
         ' overlay while looping.
         Dim tempPar = From p As GMapPolygon In geoOverlay.Polygons Where CType(p.Tag, MarkerTag).ID_TABLE = strID Select p
-        Dim x As List(Of GMapPolygon) = tempPar.ToList
-        For i As Integer = 0 To x.Count - 1
+        Dim selectedPolygons As List(Of GMapPolygon) = tempPar.ToList
+        For i As Integer = 0 To selectedPolygons.Count - 1
 
-            bounds.AddRange(x(i).Points)
+            bounds.AddRange(selectedPolygons(i).Points)
             ' Removed here and added back below after all others are reset, so the selected shapes
             ' are drawn last and appear on top.
-            geoOverlay.Polygons.Remove(x(i))
+            geoOverlay.Polygons.Remove(selectedPolygons(i))
 
         Next
 
         Dim temp = From r As GMapRoute In geoOverlay.Routes Where CType(r.Tag, MarkerTag).ID_TABLE = strID Select r
-        Dim y As List(Of GMapRoute) = temp.ToList
-        For i As Integer = 0 To y.Count - 1
+        Dim selectedRoutes As List(Of GMapRoute) = temp.ToList
+        For i As Integer = 0 To selectedRoutes.Count - 1
 
-            bounds.AddRange(y(i).Points)
-            geoOverlay.Routes.Remove(y(i))
+            bounds.AddRange(selectedRoutes(i).Points)
+            geoOverlay.Routes.Remove(selectedRoutes(i))
 
         Next
 
@@ -363,13 +363,13 @@ Public Class ucContent
         Next
 
         'Alle Polygons, die zu ID_TABLE = strID gehören, neu zeichnen
-        For i As Integer = 0 To x.Count - 1
-            objMap.SetPolygonAppearance(x(i), True)
-            geoOverlay.Polygons.Add(x(i))
+        For i As Integer = 0 To selectedPolygons.Count - 1
+            objMap.SetPolygonAppearance(selectedPolygons(i), True)
+            geoOverlay.Polygons.Add(selectedPolygons(i))
         Next
-        For i As Integer = 0 To y.Count - 1
-            objMap.SetLineAppearance(y(i), True)
-            geoOverlay.Routes.Add(y(i))
+        For i As Integer = 0 To selectedRoutes.Count - 1
+            objMap.SetLineAppearance(selectedRoutes(i), True)
+            geoOverlay.Routes.Add(selectedRoutes(i))
         Next
 
         'Zeichnen erzwingen, Damit Repaint durch OverlayChanged ausgelöst wird
@@ -399,7 +399,6 @@ Public Class ucContent
         Dim intFieldHandle As Integer
 
         'Method 1: GEO-Item sucht db-Zeile
-        Dim P = goGeoObject
         strID = item.ID_TABLE
 
         ' Matches the ID column by display text, starting at row handle 0. Integer.MinValue means
@@ -497,9 +496,9 @@ Public Class ucContent
                         If gvMain.FocusedRowHandle >= 0 Then
 
                             If Not gvMain.GetDataRow(gvMain.FocusedRowHandle) Is Nothing Then
-                                Dim intGeoType As Integer = gvMain.GetDataRow(gvMain.FocusedRowHandle)("ID").ToString()
+                                Dim intID As Integer = gvMain.GetDataRow(gvMain.FocusedRowHandle)("ID").ToString()
 
-                                If CType(item.Tag, MarkerTag).ID_TABLE = intGeoType And CType(item.Tag, MarkerTag).GeoTyp = "POI" Then
+                                If CType(item.Tag, MarkerTag).ID_TABLE = intID And CType(item.Tag, MarkerTag).GeoTyp = "POI" Then
                                     bolGeoEditVisible = True
                                 End If
 
