@@ -564,7 +564,6 @@ Public Class C_Map
             SplashScreenManager.CloseForm(False)
         Catch ex As Exception
             SplashScreenManager.CloseForm(False)
-            ex.ToString()
             C_MssgBox.ucMssgBox("Fehler Geoobjekte [ ID: " & dt.Rows(CurrentItem)("ID").ToString & "]: " & vbNewLine & ex.Message, ucMssgBoxTyp.error, "", "")
         End Try
 
@@ -659,7 +658,6 @@ Public Class C_Map
             SplashScreenManager.CloseForm(False)
         Catch ex As Exception
             SplashScreenManager.CloseForm(False)
-            ex.ToString()
             C_MssgBox.ucMssgBox("Fehler Geoobjekte [ ID: " & dt.Rows(CurrentItem)("ID").ToString & "]: " & vbNewLine & ex.Message, ucMssgBoxTyp.error, "", "")
         End Try
 
@@ -841,8 +839,7 @@ Public Class C_Map
     End Function
 
     Public Function GetCenterOfPolygon(points As List(Of PointLatLng)) As PointLatLng
-        Dim centerPoint As PointLatLng = GetCenterOfPolygon(points, False)
-        Return centerPoint
+        Return GetCenterOfPolygon(points, False)
     End Function
 
     ''' <summary>
@@ -851,11 +848,10 @@ Public Class C_Map
     ''' points(0).
     ''' </summary>
     Public Function GetPolygonArea(points As List(Of PointLatLng)) As Double
-        Dim clsMap As C_Map = New C_Map
         ' The centroid is the origin of a local flat projection. Shifting a closed ring does not
         ' change its shoelace area, but the cosine at the centroid's latitude sets the east-west
         ' scale for the whole polygon. This costs one SQL Server round trip.
-        Dim centerPoint As PointLatLng = clsMap.GetCenterOfPolygon(points, True)
+        Dim centerPoint As PointLatLng = GetCenterOfPolygon(points, True)
 
         Dim area As Double = 0.0
         Dim prevPoint As PointLatLng = points(0)
@@ -893,18 +889,15 @@ Public Class C_Map
     End Function
     Public Function GetGmapMarkerByName(strName As String, bolSelected As Boolean) As GMarkerGoogleType
 
-        ' The fallback enum values 93 (selected) and 94 are kept when strName is not a member
-        ' name.
-        Dim retType As GMarkerGoogleType = If(bolSelected, CType(93, GMarkerGoogleType), CType(94, GMarkerGoogleType))
+        ' The fallback circles Circle_Green_small (selected) and Circle_Blue_small are kept when
+        ' strName is not a member name.
+        Dim retType As GMarkerGoogleType = If(bolSelected, GMarkerGoogleType.Circle_Green_small, GMarkerGoogleType.Circle_Blue_small)
         Dim arrTypes = [Enum].GetNames(GetType(GMarkerGoogleType))
         ' The match is exact and case-sensitive against the enum names.
         For i As Integer = 0 To arrTypes.Count - 1
             If arrTypes(i) = strName Then
-                If [Enum].TryParse(arrTypes(i), retType) Then
-                    Exit For
-                Else
-                    Exit For
-                End If
+                [Enum].TryParse(arrTypes(i), retType)
+                Exit For
             End If
         Next
 
