@@ -46,7 +46,6 @@ Friend Class AppMgr
         'Path IniFile
         IniFilePath = Path.Combine(Application.StartupPath, IniFile)
 
-        Dim CommandLine As String = Command.ToString
         Dim AutoLogin As Boolean = False
 
         'Process command line
@@ -325,8 +324,6 @@ Friend Class AppMgr
     ''' Returns False only for empty input, and strError is never set.
     ''' </summary>
     Private Shared Function CheckSMTP_Property(ByVal Smtp_property As String, ByRef strError As String) As Boolean
-        Dim Liste() As String = {}
-
         CheckSMTP_Property = True
         If Smtp_property = "" Then
             CheckSMTP_Property = False
@@ -334,7 +331,7 @@ Friend Class AppMgr
     End Function
 
     Private Shared Function ChooseConnection() As Boolean
-        On Error GoTo ERR_Renamed
+        On Error GoTo ErrHandler
 
         ChooseConnection = False
         ConnectionIndex = 0
@@ -431,7 +428,7 @@ Friend Class AppMgr
 
         Exit Function
 
-ERR_Renamed:
+ErrHandler:
         ' Any error shows its text, and the result is True only if the dialog returns vbOK.
         ChooseConnection = ucMssgBox(Err.Description, ucMssgBoxTyp.CriticalError, "", "") = vbOK
 

@@ -7,7 +7,7 @@ Public Class C_ConfigWorkspace
     Private pathConfigJson As String
 
     Public Sub New()
-        pathConfigJson = Path.Combine(Application.StartupPath.ToString(), "Templates_Arbeitsbereich", "ConfigArbeitsbereich.json")
+        pathConfigJson = Path.Combine(Application.StartupPath, "Templates_Arbeitsbereich", "ConfigArbeitsbereich.json")
     End Sub
 
     Private Function getConfiguration() As FormConfiguration

@@ -4,7 +4,6 @@ Imports WfpControlLibCore
 Public Class F_About
     Public Function Run(strSQLDirPath As String)
         lcVersion.Text = "Version: " & System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString()
-        Dim strLanguage As String = WfpLocCore.C_Loc.Language
 
         Dim strDatasource As String = WfpDALCore.C_ConnStr.ConnStr()
         If Not strDatasource = "" Then
@@ -74,11 +73,11 @@ Public Class F_About
         Me.Close()
     End Sub
 
-    Private Sub PictureEdit2_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureEdit1.MouseClick
+    Private Sub PictureEdit1_MouseClick(sender As Object, e As MouseEventArgs) Handles PictureEdit1.MouseClick
         Me.Close()
     End Sub
 
-    Private Sub PictureEdit2_MouseDown(sender As Object, e As MouseEventArgs) Handles PictureEdit1.MouseDown
+    Private Sub PictureEdit1_MouseDown(sender As Object, e As MouseEventArgs) Handles PictureEdit1.MouseDown
         Me.Close()
     End Sub
 

@@ -101,12 +101,12 @@ Public Class R_MapGrid
 
         For x As Integer = 0 To columnAnzahl - 1
             Dim cellHead As New XRTableCell()
-            cellHead.Width = Fix(einzelbreite)
+            cellHead.Width = einzelbreite
             cellHead.Text = columns(x)(0).ToString
             headerRow.Cells.Add(cellHead)
 
             Dim cell As New XRTableCell()
-            cell.Width = Fix(einzelbreite)
+            cell.Width = einzelbreite
             ' With no data source given, the cell binds through the report's DataSource and
             ' DataMember.
             cell.DataBindings.Add("Text", Nothing, columns(x)(1).ToString)

@@ -16,7 +16,7 @@ INSERT INTO T_OBJEKT (ID, BEZEICHNUNG, GRUPPE, GEO_TYPE, GMAP_PIN_TYPE, GMAP_POL
  (3, N'Werkstatt', N'Standort', N'POINT', N'Circle_Green', NULL, N'Werkstatt', geometry::STGeomFromText('POINT(14.3700 48.2200)', 4326)),
  (4, N'Leitung A', N'Netz', N'LINESTRING', N'Circle_Red_small', NULL, N'Leitung A', geometry::STGeomFromText('LINESTRING(14.2858 48.3069, 14.3700 48.2200, 14.4666 48.1427)', 4326)),
  (5, N'Zone 1', N'Netz', N'POLYGON', NULL, N'LightBlue', N'Zone 1', geometry::STGeomFromText('POLYGON((14.30 48.25, 14.42 48.25, 14.42 48.18, 14.30 48.18, 14.30 48.25))', 4326));
--- Main window (issue 6): a point still without position (placed with Bearbeiten), the maps of
+-- Main window: a point still without position (placed with Bearbeiten), the maps of
 -- T_GMAP_PROVIDER, the ACL's address with its position (default map position, #ID_ACL#), the
 -- procedures the ini names (position save/cancel, custom action) and the log the custom action writes.
 INSERT INTO T_OBJEKT (ID, BEZEICHNUNG, GRUPPE, GEO_TYPE, GMAP_PIN_TYPE, GMAP_POL_COLOR, TOOLTIP, GEO) VALUES
