@@ -26,12 +26,12 @@ Public Class ReportExportTests
 
     ''' <summary>
     ''' Runs act on the window's thread; the first window of type T it opens is handed to look and then closed,
-    ''' as the user closes it. Gives the message boxes' texts.
+    ''' as the user closes it. Gives the message boxes' texts. The window is looked for every pollMs milliseconds.
     ''' </summary>
-    Friend Shared Function WhenShown(Of T As Form)(act As Action, look As Action(Of T)) As List(Of String)
+    Friend Shared Function WhenShown(Of T As Form)(act As Action, look As Action(Of T), Optional pollMs As Integer = 200) As List(Of String)
         Dim failure As Exception = Nothing
         Dim boxes = Ui(Sub()
-                           Dim tm As New Timer With {.Interval = 200}
+                           Dim tm As New Timer With {.Interval = pollMs}
                            AddHandler tm.Tick, Sub()
                                                    Dim w = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
                                                    If w Is Nothing Then Return

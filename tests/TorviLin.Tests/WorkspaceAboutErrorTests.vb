@@ -66,7 +66,8 @@ Public Class WorkspaceAboutErrorTests
                        ' the user presses Esc
                        a.GetType.GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(a, {New KeyEventArgs(Keys.Escape)})
                    End Sub
-        ReportExportTests.WhenShown(Of F_About)(Sub() f.bbiAbout.PerformClick(), look)
+        ' looked at within 10 ms of showing, before the 20-ms fade steps pass half opacity
+        ReportExportTests.WhenShown(Of F_About)(Sub() f.bbiAbout.PerformClick(), look, 10)
         Assert.Equal({"Version: " & GetType(F_Main).Assembly.GetName.Version.ToString, MainSession.Dir, "TorviLin", WfpCommCore.C_SharedData.IniFilePath, C_Main.SqlScriptDirPath}, texts)
         Assert.Equal({False, False, False, False}, hidden)
         Assert.True(firstOpacity < 0.5 AndAlso lastOpacity >= 0.99)
