@@ -337,7 +337,6 @@ Friend Class AppMgr
         ConnectionIndex = 0
 
         Dim ConfigDoc As System.Xml.Linq.XDocument = System.Xml.Linq.XDocument.Load(IniFilePath)
-        Dim ConnectionStrings = From configuration As System.Xml.Linq.XElement In ConfigDoc.Elements("configuration").Elements("connectionStrings") Select configuration
 
         ' Only entries named ConnectionMSSQL with provider System.Data.SqlClient count. With none,
         ' or just one, no dialog appears and index 0 is used.

@@ -298,8 +298,6 @@ Partial Public Class F_Main
                 Dim strReportTemplatesPath As String = IniXmlConfigKey("PathReportTemplates", IniFilePath)
                 If Directory.Exists(strReportTemplatesPath) Then
 
-                    Dim fiSQLFile As FileInfo = New FileInfo(strSQLFullName)
-
                     Dim diReportTemplatesPath As DirectoryInfo = New DirectoryInfo(strReportTemplatesPath)
                     ' Templates match "<script>_*.repx". The script name and the underscore are
                     ' cut from the caption, so "Umsatz_Monat.repx" shows as "Monat".
